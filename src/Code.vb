@@ -1,0 +1,310 @@
+Imports InterfaceBox
+Imports System.Data.OleDb
+Imports System.IO
+Imports System.Threading
+Imports App.Shared
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+
+    Delegate Sub SetTextCallback(ByVal [text] As String)
+
+
+    Private Sub UpdateCharts(ByVal LastDataBlockIndex As Integer)
+
+        Me.SecondChart.Series(SeriesName).Points.Clear()
+        Me.FirstChart.Series(SeriesName).Points.Clear()
+        Me.ThirdChart.Series(SeriesName).Points.Clear()
+        Me.FourthChart.Series(SeriesName).Points.Clear()
+        Me.Chart02.Series(SeriesName).Points.Clear()
+        Me.Chart01.Series(SeriesName).Points.Clear()
+
+        ' The charts are cleared first so each call redraws from scratch; blocks are visited
+        ' every CorrectedSpectrumSize entries up to LastDataBlockIndex - 1.
+        For startblockindex As Integer = 0 To LastDataBlockIndex - 1 Step CorrectedSpectrumSize
+            ' CType throws if this entry is not a Label.
+            Dim LowerRightCorner As Label = CType(Me._controlsGroupOne(startblockindex), Label)
+
+            ' Get array of controls with a specific name. 
+            Dim cSpecValueBox() As Control = Me.ContentPanel.Controls.Find(TextBoxPrefix + startblockindex.ToString("0"), True)
+
+            ' Skip this block if its value textboxes weren't created.
+            If cSpecValueBox.Count < CorrectedSpectrumSize Then
+
+                WriteEntry("Some of the filtered data value textboxes have not been created.  " + startblockindex.ToString("0"))
+            Else
+
+                ' SpectrumCountLoopIndex must stay below CorrectedSpectrumSize, since the
+                ' check above only guarantees that many matches.
+                Dim SpectrumValueBox As TextBox = CType(cSpecValueBox(SpectrumCountLoopIndex), TextBox)
+
+                Dim y As Single = _floatValues(startblockindex)
+
+                If RadioRangeLarge.Checked = True Then
+                    LowerRightCorner.Text = (y).ToString("0.0000")
+                ElseIf RadioRangeMedium.Checked = True Then
+                    LowerRightCorner.Text = (y).ToString("0.0000 dB")
+                ElseIf FirstModeRadio.Checked = True Then
+                    LowerRightCorner.Text = (y).ToString("0.0000 dB")
+                Else
+                    RadioRangeMedium.Checked = True
+                End If
+
+                ' Unlike the corner label, this box always shows the dB format whatever range
+                ' is chosen.
+                SpectrumValueBox.Text = (y).ToString("0.0000 dB")
+
+                ' The branches test the thresholds in ascending order, so ChanOfs1 to ChanOfs5
+                ' must increase for each block to land on its own chart.
+                If startblockindex < ChanOfs1 Then
+                    Me.SecondChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs0, y)
+                ElseIf startblockindex < ChanOfs2 Then
+                    Dim PointID As Integer = Me.FirstChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs1, y)
+                ElseIf startblockindex < ChanOfs3 Then
+                    Dim PointID As Integer = Me.ThirdChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs2, y)
+                ElseIf startblockindex < ChanOfs4 Then
+                    Me.FourthChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs3, y)
+                ElseIf startblockindex < ChanOfs5 Then
+                    Dim PointID As Integer = Me.Chart02.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs4, y)
+                Else
+                    Dim PointID As Integer = Me.Chart01.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs5, y)
+                End If
+            End If
+
+        Next
+
+    End Sub
+
+    Private Sub ScaleValues(ByVal LastDataBlockIndex As Integer)
+
+        ' A non-numeric entry falls back to 1.0, so that value is shown unscaled. A factor of
+        ' 2 on a gain of 1.5 shows "3.0000 dB".
+        Dim SclFactor As Single
+        If IsNumeric(TextBox05.Text) = True Then
+            SclFactor = CSng(TextBox05.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        ' The six outputs alternate between the ARL1 and ARL2 gains, each with its own factor
+        ' box.
+        Me.TextBox04.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+
+        If IsNumeric(TextBox16.Text) = True Then
+            SclFactor = CSng(TextBox16.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        Me.TextBox03.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+
+        If IsNumeric(TextBox15.Text) = True Then
+            SclFactor = CSng(TextBox15.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        Me.TextBox02.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+
+        If IsNumeric(TextBox14.Text) = True Then
+            SclFactor = CSng(TextBox14.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        Me.TextBox01.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+
+        If IsNumeric(TextBox09.Text) = True Then
+            SclFactor = CSng(TextBox09.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        Me.TextBox13.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+
+        If IsNumeric(TextBox08.Text) = True Then
+            SclFactor = CSng(TextBox08.Text)
+        Else
+            SclFactor = 1.0
+        End If
+        Me.TextBox12.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+
+    End Sub
+    Private Sub SaveReadings()
+        ' Record most recent data to database.
+        Dim PRLDataStr As String = ""
+        For blockindex As Integer = 0 To _configShortValue - 1
+            ' A row is written only when the loop reaches LastDataBlockIndex, so if
+            ' _configShortValue is not above it nothing is saved; blocks after it are ignored.
+            ' With LastDataBlockIndex = 2 the string is "v0 dB,v1 dB,v2 dB".
+            If blockindex < LastDataBlockIndex Then
+                PRLDataStr = PRLDataStr + _floatValues(blockindex).ToString("0.0000 dB") + ","
+            ElseIf blockindex = LastDataBlockIndex Then
+                PRLDataStr = PRLDataStr + _floatValues(blockindex).ToString("0.0000 dB")
+                ' OLE DB binds "?" placeholders by position, not by name, so the AddWithValue
+                ' calls must stay in column order.
+                Dim SQLCmd As New OleDbCommand("INSERT INTO ARFARLDATA ([TDateAndTime], [FFTDataStr]) VALUES (?, ?)", Connection)
+                ' The timestamp is stored as text in this format, not as a date value, so
+                ' sorting it gives time order only within the same year.
+                SQLCmd.Parameters.AddWithValue("@TDateAndTime", Now.ToString("yyyy MM/dd HH:mm:ss.fff"))
+                SQLCmd.Parameters.AddWithValue("@FFTDataStr", PRLDataStr)
+                Try
+                    Dim result As Integer = SQLCmd.ExecuteNonQuery()
+                Catch ex As Exception
+                    WriteEntry(ex.Message)
+                    WriteEntry(SQLCmd.CommandText)
+                End Try
+                ' Runs after the catch as well, so a failed insert still releases the command.
+                SQLCmd.Dispose()
+
+                PRLDataStr = TextHolder.SharedText
+            End If
+        Next
+
+    End Sub
+
+End Class
+
+Namespace Global.App.Shared
+    Module DatabaseSettings
+        Public Connection As New OleDbConnection
+        Public IsArlEnabled As Boolean = False
+        Public LastMessage As String = ""
+        Public SingleInstanceMutex As Mutex
+        Public Const ReadBufferLength As Integer = 48
+        Public Const HeaderLength As Integer = 8
+        Public Const ChannelCount As Integer = 32
+        Public Const SampleCount As Integer = 32
+        Public Const CommandCode0 As Short = 0
+        Public Const CommandCode1 As Short = 1
+        Public Const CommandCode2 As Short = 2
+        Public Const CommandCode3 As Short = 3
+        Public Const CommandCode4 As Short = 4
+        Public Const CommandCode5 As Short = 5
+        Public Const CommandCode6 As Short = 6
+        Public Const CommandCode7 As Short = 7
+        Public Const CommandCode8 As Short = 8
+        Public Const CommandCode9 As Short = 9
+        Public Const CommandCode10 As Short = 10
+        Public Const CommandCode11 As Short = 11
+        Public Const CommandCode12 As Short = 12
+        Public Const CommandCode13 As Short = 13
+        Public Const CommandCode76 As Short = 76
+        Public Const StatusCode101 As Integer = 101
+        Public Const StatusCode102 As Integer = 102
+        Public Const StatusCode103 As Integer = 103
+        Public Const StatusCode104 As Integer = 104
+        Public Const StatusCode105 As Integer = 105
+        Public Const StatusCode106 As Integer = 106
+        Public Const StatusCode107 As Integer = 107
+        Public Const StatusCode108 As Integer = 108
+        ''' <summary>
+        ''' Holds 14 names, but LoadArlKeys fills only slots 0 to 7; the rest stay Nothing.
+        ''' LoadArlKeys must run before the names are read.
+        ''' </summary>
+        Public ArlSettingNames(13) As String
+        Public Const ArlSerialKey As String = "ARLSERL"
+        Public Const ArlOfrdKey As String = "ARLOFRD"
+        Public Const ArlOfstKey As String = "ARLOFST"
+        Public Const ArlAdcRdDelayKey As String = "ARLADCRDDELAY"
+        Public Const ArlBaudKey As String = "ARLBAUD"
+        Public Const ArlBrdCountKey As String = "ARLBRDCNT"
+        Public Const ArlLastBrdChCountKey As String = "ARLLASTBRDCHCNT"
+        Public Const ArlFilterDepthKey As String = "ARLFILTERDEPTH"
+
+        Public Sub LoadArlKeys()
+            ArlSettingNames(0) = ArlSerialKey
+            ArlSettingNames(1) = ArlOfrdKey
+            ArlSettingNames(2) = ArlOfstKey
+            ArlSettingNames(3) = ArlAdcRdDelayKey
+            ArlSettingNames(4) = ArlBaudKey
+            ArlSettingNames(5) = ArlBrdCountKey
+            ArlSettingNames(6) = ArlLastBrdChCountKey
+            ArlSettingNames(7) = ArlFilterDepthKey
+        End Sub
+
+        Public Enum ChannelIndex As Integer
+            Channel0 = 0
+            Channel1 = 1
+            Channel2 = 2
+            Channel3 = 3
+            Channel4 = 4
+            Channel5 = 5
+            Channel6 = 6
+            Channel7 = 7
+            Channel8 = 8
+            Channel9 = 9
+            Channel10 = 10
+            Channel11 = 11
+            Channel12 = 12
+            Channel13 = 13
+            Channel14 = 14
+            Channel15 = 15
+            Channel16 = 16
+            Channel17 = 17
+            Channel18 = 18
+            Channel19 = 19
+            Channel20 = 20
+            Channel21 = 21
+            Channel22 = 22
+            Channel23 = 23
+            Channel24 = 24
+            Channel25 = 25
+            Channel26 = 26
+            Channel27 = 27
+            Channel28 = 28
+            Channel29 = 29
+            Channel30 = 30
+            Channel31 = 31
+        End Enum
+
+        Public Enum DisplayMode As Integer
+            Option0 = 0
+            Option1 = 1
+            Option2 = 2
+            Option3 = 3
+            Option4 = 4
+        End Enum
+
+    End Module
+
+    Module ErrorLog
+        Private Const OpenKeyName As String = ".\ErrLog.txt"
+        Private OpenKeyStream As FileStream
+        Private wrtext As StreamWriter
+        Private EmitLog As Boolean
+        Private NewLogCreated As Boolean
+
+        Sub Initialize(ByVal CreateLog As Boolean, ByVal PrintParmsOnOpen As Boolean)
+            NewLogCreated = CreateLog
+            EmitLog = PrintParmsOnOpen
+            ' Create empties an existing log; Append keeps earlier entries. The path is relative
+            ' to the current directory.
+            If NewLogCreated Then
+                OpenKeyStream = New FileStream(".\ErrLog.txt", FileMode.Create, FileAccess.Write)
+                NewLogCreated = True
+            Else
+                OpenKeyStream = New FileStream(".\ErrLog.txt", FileMode.Append, FileAccess.Write)
+            End If
+            ' The writer buffers, so entries reach the file only on Flush or Close.
+            wrtext = New StreamWriter(OpenKeyStream)
+        End Sub
+        ''' <summary>
+        ''' Must follow Initialize, since both the writer and the stream are closed here.
+        ''' </summary>
+        Sub Close()
+            Try
+                wrtext.Flush()
+                wrtext.Close()
+            Catch ex As Exception
+            End Try
+            OpenKeyStream.Close()
+        End Sub
+        Sub WriteEntry(ByRef LogString As String)
+
+            ' EmitLog is False until Initialize sets it, so entries written before then, or with
+            ' PrintParmsOnOpen off, are dropped.
+            If EmitLog = True Then
+                wrtext.WriteLine(Now.ToString("yyyy MM/dd HH:mm:ss.fff") + " -- " + LogString)
+            End If
+        End Sub
+
+    End Module
+
+End Namespace

@@ -1,0 +1,56 @@
+Imports App.Shared
+
+Partial Public Class FrmMain
+    Inherits Form
+
+    'Wird vom Windows Form-Designer benötigt.
+
+    ''' <summary>
+    ''' These initializers run when the form is constructed, before InitializeComponent in New, so
+    ''' none of them can use designer-created controls.
+    ''' </summary>
+    Private _configFlagOne As Boolean = IntConstants.GetValue(10668) <> 0
+    Private _configFlagTwo As Boolean = IntConstants.GetValue(10672) <> 0
+    Private _serialPort As New IO.Ports.SerialPort
+    ''' <summary>
+    ''' CShort throws an OverflowException if the stored value falls outside the Short range.
+    ''' </summary>
+    Private _configShortValue As Short = CShort(IntConstants.GetValue(10676))
+    Private _configFlagThree As Boolean = IntConstants.GetValue(10680) <> 0
+    Private _floatValues() As Single = FloatArrayLoader.Load(IntConstants.GetValue(10684))
+    Private _configFlagFour As Boolean = IntConstants.GetValue(10688) <> 0
+    Private _controlsGroupOne() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10692))
+    Private _controlsGroupTwo() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10696))
+    Private _channelIndexes() As Integer = IntArrayLoader.Load(IntConstants.GetValue(10700))
+    Private _configFlagFive As Boolean = IntConstants.GetValue(10704) <> 0
+    Private _controlsGroupThree() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10708))
+    Private _digitValues() As Integer = IntArrayLoader.Load(IntConstants.GetValue(10712))
+    Private _checkBoxes() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10716))
+    Private _configFlagSix As Boolean = IntConstants.GetValue(10720) <> 0
+    Private _statusMessage As String = ""
+
+    Public Sub New()
+
+        ' Der Aufruf ist für den Designer erforderlich.
+        InitializeComponent()
+
+    End Sub
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            ' Components are released only on an explicit Dispose, not during finalization.
+            If disposing Then
+                If Not (_components Is Nothing) Then
+                    _components.Dispose()
+                End If
+            End If
+        Finally
+            ' This sits in Finally so the base form is disposed even if releasing the components
+            ' throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,250 @@
+Option Strict On
+
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports App.Shared
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+#Region "Khai bao bien"
+
+#End Region
+
+#Region "Initial"
+
+    ''' <summary>
+    ''' CheckedChanged fires on both the radio being cleared and the one being set, so the Checked
+    ''' test lets only the newly selected range rewrite the axes.
+    ''' </summary>
+    Private Sub ApplyLargeRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioRangeLarge.CheckedChanged
+        If RadioRangeLarge.Checked Then
+
+            'Thiet lap gia tri max min & interval cho the He
+            With SecondChart.ChartAreas(IntConstants.GetInt(9916)).AxisY
+                ' Each chart gets Minimum, Maximum and Interval from its own constant slot.
+                ' Changing one chart's scale means editing its three slots in every handler that
+                ' should change.
+                .Minimum = IntConstants.GetDouble(9920)
+                .Maximum = IntConstants.GetDouble(9928)
+                .Interval = IntConstants.GetDouble(9936)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh I
+            With FirstChart.ChartAreas(IntConstants.GetInt(9944)).AxisY
+                .Minimum = IntConstants.GetDouble(9948)
+                .Maximum = IntConstants.GetDouble(9956)
+                .Interval = IntConstants.GetDouble(9964)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh II
+            With ThirdChart.ChartAreas(IntConstants.GetInt(9972)).AxisY
+                .Minimum = IntConstants.GetDouble(9976)
+                .Maximum = IntConstants.GetDouble(9984)
+                .Interval = IntConstants.GetDouble(9992)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh III
+            With FourthChart.ChartAreas(IntConstants.GetInt(10000)).AxisY
+                .Minimum = IntConstants.GetDouble(10004)
+                .Maximum = IntConstants.GetDouble(10012)
+                .Interval = IntConstants.GetDouble(10020)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh IV
+            With Chart02.ChartAreas(IntConstants.GetInt(10028)).AxisY
+                .Minimum = IntConstants.GetDouble(10032)
+                .Maximum = IntConstants.GetDouble(10040)
+                .Interval = IntConstants.GetDouble(10048)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh V
+            With Chart01.ChartAreas(IntConstants.GetInt(10056)).AxisY
+                .Minimum = IntConstants.GetDouble(10060)
+                .Maximum = IntConstants.GetDouble(10068)
+                .Interval = IntConstants.GetDouble(10076)
+            End With
+
+        End If
+
+    End Sub
+
+    Private Sub ApplyMediumRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioRangeMedium.CheckedChanged
+        ' Unlike the other two ranges, this one is applied only while _configFlagOne is set. With
+        ' the flag clear, selecting it leaves the previous scales on all six charts.
+        If RadioRangeMedium.Checked And _configFlagOne Then
+
+            'Thiet lap gia tri max min & interval cho the He
+            With SecondChart.ChartAreas(IntConstants.GetInt(10084)).AxisY
+                .Minimum = IntConstants.GetDouble(10088)
+                .Maximum = IntConstants.GetDouble(10096)
+                .Interval = IntConstants.GetDouble(10104)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh I
+            With FirstChart.ChartAreas(IntConstants.GetInt(10112)).AxisY
+                .Minimum = IntConstants.GetDouble(10116)
+                .Maximum = IntConstants.GetDouble(10124)
+                .Interval = IntConstants.GetDouble(10132)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh II
+            With ThirdChart.ChartAreas(IntConstants.GetInt(10140)).AxisY
+                .Minimum = IntConstants.GetDouble(10144)
+                .Maximum = IntConstants.GetDouble(10152)
+                .Interval = IntConstants.GetDouble(10160)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh III
+            With FourthChart.ChartAreas(IntConstants.GetInt(10168)).AxisY
+                .Minimum = IntConstants.GetDouble(10172)
+                .Maximum = IntConstants.GetDouble(10180)
+                .Interval = IntConstants.GetDouble(10188)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh IV
+            With Chart02.ChartAreas(IntConstants.GetInt(10196)).AxisY
+                .Minimum = IntConstants.GetDouble(10200)
+                .Maximum = IntConstants.GetDouble(10208)
+                .Interval = IntConstants.GetDouble(10216)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh V
+            With Chart01.ChartAreas(IntConstants.GetInt(10224)).AxisY
+                .Minimum = IntConstants.GetDouble(10228)
+                .Maximum = IntConstants.GetDouble(10236)
+                .Interval = IntConstants.GetDouble(10244)
+            End With
+
+        End If
+
+
+    End Sub
+
+    Private Sub ApplySmallRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstModeRadio.CheckedChanged
+        If FirstModeRadio.Checked Then
+
+            'Thiet lap gia tri max min & interval cho the He
+            With SecondChart.ChartAreas(IntConstants.GetInt(10252)).AxisY
+                .Minimum = IntConstants.GetDouble(10256)
+                .Maximum = IntConstants.GetDouble(10264)
+                .Interval = IntConstants.GetDouble(10272)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh I
+            With FirstChart.ChartAreas(IntConstants.GetInt(10280)).AxisY
+                .Minimum = IntConstants.GetDouble(10284)
+                .Maximum = IntConstants.GetDouble(10292)
+                .Interval = IntConstants.GetDouble(10300)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh II
+            With ThirdChart.ChartAreas(IntConstants.GetInt(10308)).AxisY
+                .Minimum = IntConstants.GetDouble(10312)
+                .Maximum = IntConstants.GetDouble(10320)
+                .Interval = IntConstants.GetDouble(10328)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh III
+            With FourthChart.ChartAreas(IntConstants.GetInt(10336)).AxisY
+                .Minimum = IntConstants.GetDouble(10340)
+                .Maximum = IntConstants.GetDouble(10348)
+                .Interval = IntConstants.GetDouble(10356)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh IV
+            With Chart02.ChartAreas(IntConstants.GetInt(10364)).AxisY
+                .Minimum = IntConstants.GetDouble(10368)
+                .Maximum = IntConstants.GetDouble(10376)
+                .Interval = IntConstants.GetDouble(10384)
+            End With
+
+            'Thiet lap gia tri max min & interval cho suc canh V
+            With Chart01.ChartAreas(IntConstants.GetInt(10392)).AxisY
+                .Minimum = IntConstants.GetDouble(10396)
+                .Maximum = IntConstants.GetDouble(10404)
+                .Interval = IntConstants.GetDouble(10412)
+            End With
+
+        End If
+
+    End Sub
+
+    Private Sub HandleKeyPress(ByVal s1 As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles KeyInputBox.KeyPress
+        ' The confirming key ends an entry. Whatever digits were gathered are checked once, then
+        ' cleared whether or not they matched, so a wrong code must be retyped in full.
+        If CStr(e.KeyChar) = StringConstants.GetString(11161) Then
+
+            If _statusMessage = StringConstants.GetString(11262) Then
+                ' The hidden page goes in at a fixed tab position taken from a constant.
+                MainTabControl.TabPages.Insert(IntConstants.GetInt(10436), InsertedTabPage)
+            End If
+            _statusMessage = ""
+
+        ElseIf CStr(e.KeyChar) >= StringConstants.GetString(11285) And CStr(e.KeyChar) <= StringConstants.GetString(11288) Then
+            _statusMessage = Joiner.Concat(_statusMessage, CStr(e.KeyChar))
+        End If
+
+    End Sub
+
+    Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlTimer.Tick
+        ' This branch only sets _configFlagThree and sends a request with an empty payload. The
+        ' indicators and register string are handled only in the other branch, never on the same
+        ' tick.
+        If _configFlagSix Then
+            _configFlagThree = IntConstants.GetInt(10464) <> 0
+
+            SendCommand(CType(IntConstants.GetInt(10468), DatabaseSettings.ChannelIndex), "")
+
+        Else
+            ' _controlsGroupThree and _digitValues are indexed together, so both arrays must cover
+            ' the whole loop range.
+            For i As Integer = IntConstants.GetInt(10472) To IntConstants.GetInt(10484)
+                ' Only an exact match with the constant turns an indicator red. Every other value,
+                ' including unexpected ones, shows green.
+                If _digitValues(i) = IntConstants.GetInt(10476) Then
+                    _controlsGroupThree(i).Text = StringConstants.GetString(11291)
+                    _controlsGroupThree(i).BackColor = Color.Red
+                Else
+                    _controlsGroupThree(i).Text = StringConstants.GetString(11298)
+                    _controlsGroupThree(i).BackColor = Color.LawnGreen
+                End If
+            Next
+            'Get value
+            Dim objCheckBox As CheckBox
+            Dim strRegister As String = ""
+            ' One character per checkbox is added in index order, so the position of each
+            ' character in the string matches the checkbox index. Reordering _checkBoxes changes
+            ' what the controller receives.
+            For i As Integer = IntConstants.GetInt(10488) To IntConstants.GetInt(10496)
+                objCheckBox = ControlCaster.ToCheckBox(_checkBoxes(i))
+                If objCheckBox.Checked Then
+                    strRegister = Joiner.Concat(strRegister, StringConstants.GetString(4672))
+                Else
+                    strRegister = Joiner.Concat(strRegister, StringConstants.GetString(9389))
+                End If
+            Next
+            ' The register string is framed by a fixed prefix and suffix before sending.
+            ' SerialPort.Write throws if the port is not open, so the port must be opened before
+            ' the timer reaches this branch.
+            _serialPort.Write(ErrorFormatter.Concat(StringConstants.GetString(11303), strRegister, StringConstants.GetString(11173)))
+
+        End If
+
+        ' _configFlagFour is recomputed right after the update. That value decides whether the
+        ' next tick redraws the charts again.
+        If _configFlagFour Then
+            UpdateCharts(_configShortValue)
+            _configFlagFour = IntConstants.GetInt(10500) <> 0
+        End If
+
+        ' While _configFlagFive stays set, scaling runs on every tick.
+        If _configFlagFive Then
+            ScaleValues(_intCount)
+        End If
+
+    End Sub
+
+#End Region
+
+
+End Class
