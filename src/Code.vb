@@ -10,6 +10,31 @@ Partial Public Class FrmMain
 
     Delegate Sub SetTextCallback(ByVal [text] As String)
 
+    Private Const CorrectedSpectrumSize As Integer = 1
+    Private Const SpectrumCountLoopIndex As Integer = 0
+    Private Const ChanOfs0 As Integer = 1
+    Private Const ChanOfs1 As Integer = 8
+    Private Const ChanOfs2 As Integer = 16
+    Private Const ChanOfs3 As Integer = 24
+    Private Const ChanOfs4 As Integer = 32
+    Private Const ChanOfs5 As Integer = 40
+    Private Const ChanNumIndARL1 As Integer = 0
+    Private Const ChanNumIndARL2 As Integer = 1
+
+    ' The series every chart draws into.
+    Private ReadOnly Property SeriesName As String
+        Get
+            Return StringConstants.GetString(2278)
+        End Get
+    End Property
+
+    ' The name prefix of the final-reading text boxes built per channel on Load.
+    Private ReadOnly Property TextBoxPrefix As String
+        Get
+            Return StringConstants.GetString(10536)
+        End Get
+    End Property
+
 
     Private Sub UpdateCharts(ByVal LastDataBlockIndex As Integer)
 
@@ -126,7 +151,7 @@ Partial Public Class FrmMain
         Me.TextBox12.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
     End Sub
-    Private Sub SaveReadings()
+    Private Sub SaveReadings(ByVal LastDataBlockIndex As Integer)
         ' Record most recent data to database.
         Dim PRLDataStr As String = ""
         For blockindex As Integer = 0 To _configShortValue - 1
@@ -252,6 +277,8 @@ Namespace Global.App.Shared
             Channel29 = 29
             Channel30 = 30
             Channel31 = 31
+            GATEWAY = 32
+            FROMCBUS = 33
         End Enum
 
         Public Enum DisplayMode As Integer

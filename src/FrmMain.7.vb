@@ -120,6 +120,9 @@ Partial Public Class FrmMain
     End Sub
 
 #Region " Inputs and Outputs Changed "
+    Private GatewayTypeInUse As Short
+    Private CBusTypeInUse As Short
+
     Private Sub OnPrimaryButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         ' The type name must match exactly, so a subclass of Button is ignored.
         If (sender.GetType().ToString() = "System.Windows.Forms.Button") Then

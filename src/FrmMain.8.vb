@@ -163,7 +163,7 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "Combo Boxes"
-    Private Sub HideDataTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HideDataTabButton.Click
+    Private Sub HideDataTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
         ' Only the tab is removed. InsertedTabPage and its text boxes stay alive, so
         ' ReadInputValues can still find them.
         MainTabControl.TabPages.Remove(InsertedTabPage)

@@ -186,7 +186,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlTimer.Tick
+    Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         ' This branch only sets _configFlagThree and sends a request with an empty payload. The
         ' indicators and register string are handled only in the other branch, never on the same
         ' tick.

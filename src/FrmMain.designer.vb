@@ -67,4 +67,6 @@ Partial Class FrmMain
     Friend WithEvents ContentLabel As System.Windows.Forms.Label
     Friend WithEvents ContentTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ContentCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents KeyInputBox As System.Windows.Forms.TextBox
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -5,6 +5,12 @@ Partial Public Class FrmMain
     'Required by the Windows Form Designer
     Private _components As System.ComponentModel.IContainer
 
+    'NOTE: The following procedure is required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        _components = New System.ComponentModel.Container()
+    End Sub
+
     ''' <summary>
     ''' Because these fields are declared WithEvents, any handler written with a Handles clause
     ''' follows whatever control is assigned to the field. Assigning a new control detaches those
