@@ -194,9 +194,10 @@ Partial Public Class FrmMain
             If index >= IntConstants.GetInt(8220) Then
                 Exit For
             End If
-            ' CInt throws InvalidCastException on a non-digit character; slots filled before that
-            ' character keep their new values.
-            _digitValues(index) = CInt(digits.Substring(index, IntConstants.GetInt(8224)))
+            ' A non-digit character is skipped, and its slot keeps its earlier value.
+            If IsNumeric(digits.Substring(index, IntConstants.GetInt(8224))) Then
+                _digitValues(index) = CInt(digits.Substring(index, IntConstants.GetInt(8224)))
+            End If
         Next
     End Sub
 
@@ -237,9 +238,9 @@ Partial Public Class FrmMain
         message = message.Trim()
         ' Messages are handled only while this flag is set; otherwise they are ignored.
         If _configFlagThree Then
-            ' Substring throws ArgumentOutOfRangeException if the message is shorter than the code
-            ' field.
-            field = message.Substring(IntConstants.GetInt(8244), IntConstants.GetInt(8248))
+            ' A message shorter than the code field leaves field empty, so it is handled as a
+            ' non-numeric code.
+            If message.Length >= IntConstants.GetInt(8244) + IntConstants.GetInt(8248) Then field = message.Substring(IntConstants.GetInt(8244), IntConstants.GetInt(8248))
             If IsNumeric(field) Then
                 code = CShort(CInt(field))
             Else
@@ -267,8 +268,8 @@ Partial Public Class FrmMain
                     DetailsGroup.Text = Joiner.Join(StringConstants.GetText(9352), rest)
                 Case 1
                     rest = SplitAtDelimiter(rest, field)
-                    ' CInt throws InvalidCastException if this item is not numeric.
-                    subCode = CInt(field)
+                    ' A non-numeric item is skipped and leaves subCode unchanged.
+                    If IsNumeric(field) Then subCode = CInt(field)
             End Select
             _configFlagThree = IntConstants.GetInt(8300) <> 0
         End If
