@@ -192,9 +192,9 @@ Partial Public Class FrmMain
                 If sw.Text.Trim = Nothing Then
                     mValueString = Joiner.Concat(mValueString, StringConstants.GetString(11188))
                 Else
-                    If CLng(sw.Text) > IntConstants.GetLong(9884) Or CLng(sw.Text) < IntConstants.GetLong(9892) Then
-                        ' One out-of-range box stops the whole read: the message names the box,
-                        ' focus moves to it, and the string built so far is dropped.
+                    If Not IsNumeric(sw.Text) OrElse (CLng(sw.Text) > IntConstants.GetLong(9884) Or CLng(sw.Text) < IntConstants.GetLong(9892)) Then
+                        ' One non-numeric or out-of-range box stops the whole read: the message
+                        ' names the box, focus moves to it, and the string built so far is dropped.
                         MsgBox(ErrorFormatter.Concat(StringConstants.GetString(10145), (i + IntConstants.GetInt(9900)).ToString, StringConstants.GetString(11203)), CType(IntConstants.GetInt(9904), MsgBoxStyle), ObjectHolder.SharedValue)
                         sw.Focus()
                         Return
