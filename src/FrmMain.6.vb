@@ -307,8 +307,13 @@ Partial Public Class FrmMain
 
         ' ============================== Initialization finished
 
-        ' Run only once
-        DatabaseSettings.SingleInstanceMutex = New Threading.Mutex(IntConstants.GetInteger(9200) <> 0)
+        ' Run only once: a second copy finds the named mutex already there and closes.
+        Dim createdNew As Boolean
+        DatabaseSettings.SingleInstanceMutex = New Threading.Mutex(IntConstants.GetInteger(9200) <> 0, Application.ProductName, createdNew)
+        If Not createdNew Then
+            Close()
+            Exit Sub
+        End If
         ' This runs after the lock is created, near the end of startup.
         DatabaseSettings.LoadArlKeys()
         _configFlagOne = IntConstants.GetInteger(9204) <> 0
