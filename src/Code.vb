@@ -38,12 +38,12 @@ Partial Public Class FrmMain
 
     Private Sub UpdateCharts(ByVal LastDataBlockIndex As Integer)
 
-        Me.SecondChart.Series(SeriesName).Points.Clear()
-        Me.FirstChart.Series(SeriesName).Points.Clear()
-        Me.ThirdChart.Series(SeriesName).Points.Clear()
-        Me.FourthChart.Series(SeriesName).Points.Clear()
-        Me.Chart02.Series(SeriesName).Points.Clear()
-        Me.Chart01.Series(SeriesName).Points.Clear()
+        Me.ChartCh1to8.Series(SeriesName).Points.Clear()
+        Me.ChartCh9to16.Series(SeriesName).Points.Clear()
+        Me.ChartCh17to24.Series(SeriesName).Points.Clear()
+        Me.ChartCh25to32.Series(SeriesName).Points.Clear()
+        Me.ChartCh33to40.Series(SeriesName).Points.Clear()
+        Me.ChartCh41to48.Series(SeriesName).Points.Clear()
 
         ' The charts are cleared first so each call redraws from scratch; blocks are visited
         ' every CorrectedSpectrumSize entries up to LastDataBlockIndex - 1.
@@ -52,7 +52,7 @@ Partial Public Class FrmMain
             Dim LowerRightCorner As Label = CType(Me._controlsGroupOne(startblockindex), Label)
 
             ' Get array of controls with a specific name. 
-            Dim cSpecValueBox() As Control = Me.ContentPanel.Controls.Find(TextBoxPrefix + startblockindex.ToString("0"), True)
+            Dim cSpecValueBox() As Control = Me.Panel1.Controls.Find(TextBoxPrefix + startblockindex.ToString("0"), True)
 
             ' Skip this block if its value textboxes weren't created.
             If cSpecValueBox.Count < CorrectedSpectrumSize Then
@@ -66,14 +66,14 @@ Partial Public Class FrmMain
 
                 Dim y As Single = _floatValues(startblockindex)
 
-                If RadioRangeLarge.Checked = True Then
+                If RadMicron.Checked = True Then
                     LowerRightCorner.Text = (y).ToString("0.0000")
-                ElseIf RadioRangeMedium.Checked = True Then
+                ElseIf RadSubMicron.Checked = True Then
                     LowerRightCorner.Text = (y).ToString("0.0000 dB")
-                ElseIf FirstModeRadio.Checked = True Then
+                ElseIf RadSubSubMicron.Checked = True Then
                     LowerRightCorner.Text = (y).ToString("0.0000 dB")
                 Else
-                    RadioRangeMedium.Checked = True
+                    RadSubMicron.Checked = True
                 End If
 
                 ' Unlike the corner label, this box always shows the dB format whatever range
@@ -83,17 +83,17 @@ Partial Public Class FrmMain
                 ' The branches test the thresholds in ascending order, so ChanOfs1 to ChanOfs5
                 ' must increase for each block to land on its own chart.
                 If startblockindex < ChanOfs1 Then
-                    Me.SecondChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs0, y)
+                    Me.ChartCh1to8.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs0, y)
                 ElseIf startblockindex < ChanOfs2 Then
-                    Dim PointID As Integer = Me.FirstChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs1, y)
+                    Dim PointID As Integer = Me.ChartCh9to16.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs1, y)
                 ElseIf startblockindex < ChanOfs3 Then
-                    Dim PointID As Integer = Me.ThirdChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs2, y)
+                    Dim PointID As Integer = Me.ChartCh17to24.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs2, y)
                 ElseIf startblockindex < ChanOfs4 Then
-                    Me.FourthChart.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs3, y)
+                    Me.ChartCh25to32.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs3, y)
                 ElseIf startblockindex < ChanOfs5 Then
-                    Dim PointID As Integer = Me.Chart02.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs4, y)
+                    Dim PointID As Integer = Me.ChartCh33to40.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs4, y)
                 Else
-                    Dim PointID As Integer = Me.Chart01.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs5, y)
+                    Dim PointID As Integer = Me.ChartCh41to48.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs5, y)
                 End If
             End If
 
@@ -106,49 +106,49 @@ Partial Public Class FrmMain
         ' A non-numeric entry falls back to 1.0, so that value is shown unscaled. A factor of
         ' 2 on a gain of 1.5 shows "3.0000 dB".
         Dim SclFactor As Single
-        If IsNumeric(TextBox05.Text) = True Then
-            SclFactor = CSng(TextBox05.Text)
+        If IsNumeric(TxtEncoder1Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder1Factor.Text)
         Else
             SclFactor = 1.0
         End If
         ' The six outputs alternate between the ARL1 and ARL2 gains, each with its own factor
         ' box.
-        Me.TextBox04.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder1Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
-        If IsNumeric(TextBox16.Text) = True Then
-            SclFactor = CSng(TextBox16.Text)
+        If IsNumeric(TxtEncoder2Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder2Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TextBox03.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder2Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
-        If IsNumeric(TextBox15.Text) = True Then
-            SclFactor = CSng(TextBox15.Text)
+        If IsNumeric(TxtEncoder3Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder3Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TextBox02.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder3Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
-        If IsNumeric(TextBox14.Text) = True Then
-            SclFactor = CSng(TextBox14.Text)
+        If IsNumeric(TxtEncoder4Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder4Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TextBox01.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder4Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
-        If IsNumeric(TextBox09.Text) = True Then
-            SclFactor = CSng(TextBox09.Text)
+        If IsNumeric(TxtEncoder5Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder5Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TextBox13.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder5Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
-        If IsNumeric(TextBox08.Text) = True Then
-            SclFactor = CSng(TextBox08.Text)
+        If IsNumeric(TxtEncoder6Factor.Text) = True Then
+            SclFactor = CSng(TxtEncoder6Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TextBox12.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder6Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
     End Sub
     Private Sub SaveReadings(ByVal LastDataBlockIndex As Integer)

@@ -205,8 +205,8 @@ Partial Public Class FrmMain
     ''' This updates controls, so it runs only through Invoke from the reading loop.
     ''' </summary>
     Private Sub SetOutputText(ByVal text As String)
-        SecondTextBox.Text = text
-        ButtonSend.Text = StringConstants.GetText(9332)
+        TxtAdcCountFrame.Text = text
+        BtnModeSelect.Text = StringConstants.GetText(9332)
     End Sub
 
     ' Returns the value that follows the marker, up to the next separator
@@ -255,17 +255,17 @@ Partial Public Class FrmMain
             Select Case code - IntConstants.GetInt(8264)
                 Case 0
                     _configFlagTwo = IntConstants.GetInt(8268) <> 0
-                    DetailsGroup.Enabled = IntConstants.GetInt(8272) <> 0
-                    GroupControls.Enabled = IntConstants.GetInt(8276) <> 0
-                    ButtonSend.Enabled = IntConstants.GetInt(8280) <> 0
-                    ApplyButton.Enabled = IntConstants.GetInt(8284) <> 0
-                    AddButton.Enabled = IntConstants.GetInt(8288) <> 0
+                    GroupDeviceInfo.Enabled = IntConstants.GetInt(8272) <> 0
+                    GroupDispResolution.Enabled = IntConstants.GetInt(8276) <> 0
+                    BtnModeSelect.Enabled = IntConstants.GetInt(8280) <> 0
+                    BtnReadOffsets.Enabled = IntConstants.GetInt(8284) <> 0
+                    BtnApplyOffsets.Enabled = IntConstants.GetInt(8288) <> 0
                     _configFlagSix = IntConstants.GetInt(8292) <> 0
-                    ' The first item goes to InputTextBox, and everything after it becomes part of
+                    ' The first item goes to TxtDeviceTitle, and everything after it becomes part of
                     ' the group caption.
                     rest = SplitAtDelimiter(rest, field)
-                    InputTextBox.Text = field
-                    DetailsGroup.Text = Joiner.Join(StringConstants.GetText(9352), rest)
+                    TxtDeviceTitle.Text = field
+                    GroupDeviceInfo.Text = Joiner.Join(StringConstants.GetText(9352), rest)
                 Case 1
                     rest = SplitAtDelimiter(rest, field)
                     ' A non-numeric item is skipped and leaves subCode unchanged.

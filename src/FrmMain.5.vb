@@ -23,8 +23,8 @@ Partial Public Class FrmMain
 
         icount = IntConstants.GetValue(8304)
 
-        ButtonSend.Text = StringConstants.GetString(9367)
-        SecondTextBox.Text = cRawValue
+        BtnModeSelect.Text = StringConstants.GetString(9367)
+        TxtAdcCountFrame.Text = cRawValue
 
 
         'If the string containing data is filled we can go
@@ -76,27 +76,27 @@ Partial Public Class FrmMain
         Dim fcDummy = ""
 
         _configFlagTwo = IntConstants.GetValue(8340) <> 0
-        DetailsGroup.Enabled = IntConstants.GetValue(8344) <> 0
-        GroupControls.Enabled = IntConstants.GetValue(8348) <> 0
-        ButtonSend.Enabled = IntConstants.GetValue(8352) <> 0
-        ApplyButton.Enabled = IntConstants.GetValue(8356) <> 0
-        AddButton.Enabled = IntConstants.GetValue(8360) <> 0
+        GroupDeviceInfo.Enabled = IntConstants.GetValue(8344) <> 0
+        GroupDispResolution.Enabled = IntConstants.GetValue(8348) <> 0
+        BtnModeSelect.Enabled = IntConstants.GetValue(8352) <> 0
+        BtnReadOffsets.Enabled = IntConstants.GetValue(8356) <> 0
+        BtnApplyOffsets.Enabled = IntConstants.GetValue(8360) <> 0
         _configFlagSix = IntConstants.GetValue(8364) <> 0
 
         cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
-        InputTextBox.Text = fcDummy
+        TxtDeviceTitle.Text = fcDummy
         cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
-        DetailsGroup.Text = Joiner.Join(StringConstants.GetString(9352), fcDummy)
-        ContentTextBox.Text = cRawValue
+        GroupDeviceInfo.Text = Joiner.Join(StringConstants.GetString(9352), fcDummy)
+        TxtDeviceInfo.Text = cRawValue
 
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9397)))
         Dim cMessage As String
         If iPos >= IntConstants.GetValue(8368) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8372), IntConstants.GetValue(8376))) Then
-                DetailsHeaderLabel.Text = Joiner.Join(StringConstants.GetString(9404), cRawValue.Substring(iPos + IntConstants.GetValue(8380), IntConstants.GetValue(8384)))
+                LblInductiveProbeChannels.Text = Joiner.Join(StringConstants.GetString(9404), cRawValue.Substring(iPos + IntConstants.GetValue(8380), IntConstants.GetValue(8384)))
             End If
         Else
-            DetailsHeaderLabel.Text = StringConstants.GetString(9457)
+            LblInductiveProbeChannels.Text = StringConstants.GetString(9457)
             cMessage = Joiner.Join(StringConstants.GetString(9512), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
@@ -105,11 +105,11 @@ Partial Public Class FrmMain
         If iPos >= IntConstants.GetValue(8388) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8392), IntConstants.GetValue(8396))) Then
                 _intCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404))))
-                DetailsCountLabel.Text = Joiner.Join(StringConstants.GetString(9582), _intCount.ToString)
+                LblEncoderChannels.Text = Joiner.Join(StringConstants.GetString(9582), _intCount.ToString)
             End If
         Else
             _intCount = CShort(IntConstants.GetValue(8408))
-            DetailsCountLabel.Text = StringConstants.GetString(9619)
+            LblEncoderChannels.Text = StringConstants.GetString(9619)
             cMessage = Joiner.Join(StringConstants.GetString(9658), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
@@ -136,17 +136,17 @@ Partial Public Class FrmMain
             ErrorLog.WriteEntry(cMessage)
         End If
 
-        DetailsNoteLabel.Text = Formatter.Format(StringConstants.GetString(9861), _offsetC.ToString, StringConstants.GetString(9886), _offsetD.ToString)
+        LblDigitalInputsOutputs.Text = Formatter.Format(StringConstants.GetString(9861), _offsetC.ToString, StringConstants.GetString(9886), _offsetD.ToString)
 
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9917)))
         If iPos >= IntConstants.GetValue(8460) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8464), IntConstants.GetValue(8468))) Then
                 _offsetE = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476))))
-                DetailsValueLabel.Text = Joiner.Join(StringConstants.GetString(9924), _offsetE.ToString)
+                LblTemperatureChannels.Text = Joiner.Join(StringConstants.GetString(9924), _offsetE.ToString)
             End If
         Else
             _offsetE = CShort(IntConstants.GetValue(8480))
-            DetailsValueLabel.Text = StringConstants.GetString(9957)
+            LblTemperatureChannels.Text = StringConstants.GetString(9957)
             cMessage = Joiner.Join(StringConstants.GetString(9992), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
@@ -172,7 +172,7 @@ Partial Public Class FrmMain
                 If cRawValue = Nothing Then Exit For
 
                 'Find the textbox we need to display the value in
-                Dim tbbox() As Control = ContentPanel.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8504) <> 0)
+                Dim tbbox() As Control = Panel1.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8504) <> 0)
 
                 'Check if we found the textbox and only display if we found one
                 If tbbox.Count < IntConstants.GetValue(8508) Then
@@ -225,7 +225,7 @@ Partial Public Class FrmMain
             'Loop just as long as the data string contains data
             For iCount = IntConstants.GetValue(8532) To _configShortValue - IntConstants.GetValue(8536) Step IntConstants.GetValue(8568)
                 If cRawValue = Nothing Then Exit For
-                Dim tbbox() As Control = ContentPanel.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8548) <> 0)
+                Dim tbbox() As Control = Panel1.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8548) <> 0)
                 If tbbox.Count < IntConstants.GetValue(8552) Then
                     cMessage = Joiner.Join(StringConstants.GetString(10074), iCount.ToString(StringConstants.GetString(9163)))
                     ErrorLog.WriteEntry(cMessage)
@@ -287,7 +287,7 @@ Partial Public Class FrmMain
     Private Sub OnMainFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
         DatabaseSettings.IsArlEnabled = IntConstants.GetValue(8604) <> 0
-        RefreshTimer.Enabled = IntConstants.GetValue(8608) <> 0
+        Timer1.Enabled = IntConstants.GetValue(8608) <> 0
 
         If _serialPort.IsOpen Then
             _serialPort.DiscardInBuffer()

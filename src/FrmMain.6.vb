@@ -18,7 +18,7 @@ Partial Public Class FrmMain
         '----------------------------------------------------- Set up the options comboboxes
         Dim I As Integer
 
-        With SourceComboBox
+        With ComboSerialPorts
             .Items.Add(StringConstants.GetString(10202))
             .Items.Add(StringConstants.GetString(10225))
         End With
@@ -27,10 +27,10 @@ Partial Public Class FrmMain
         ' The port names go after the fixed entries already in the list. If GetPortNames returns
         ' an empty array, the loop body never runs and only the fixed entries are offered.
         For I = IntConstants.GetInteger(8620) To asPorts.Length - 1 Step IntConstants.GetInteger(8624)
-            Dim pid As Integer = SourceComboBox.Items.Add(asPorts(I))
+            Dim pid As Integer = ComboSerialPorts.Items.Add(asPorts(I))
         Next I
 
-        With TargetComboBox
+        With ComboBaudRate
             .Items.Add(StringConstants.GetString(10232))
             .Items.Add(StringConstants.GetString(10255))
             .Items.Add(StringConstants.GetString(10264))
@@ -51,18 +51,18 @@ Partial Public Class FrmMain
         sProtocol = GetSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10357), "")
 
         If sProtocol = "" Then
-            SourceComboBox.Text = StringConstants.GetString(10202)
+            ComboSerialPorts.Text = StringConstants.GetString(10202)
         Else
-            SourceComboBox.Text = sProtocol
+            ComboSerialPorts.Text = sProtocol
         End If
 
-        ' The value saved under this key is shown in TargetComboBox. An empty value restores the
+        ' The value saved under this key is shown in ComboBaudRate. An empty value restores the
         ' default set above.
         sCOMPort = GetSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10374), "")
         If sCOMPort = "" Then
-            TargetComboBox.Text = StringConstants.GetString(10232)
+            ComboBaudRate.Text = StringConstants.GetString(10232)
         Else
-            TargetComboBox.Text = sCOMPort
+            ComboBaudRate.Text = sCOMPort
         End If
 
 
@@ -96,7 +96,7 @@ Partial Public Class FrmMain
                 .Font = New Font(StringConstants.GetString(1448), IntConstants.GetSingle(8668), CType(IntConstants.GetInteger(8672), FontStyle))
                 .TextAlign = CType(IntConstants.GetInteger(8676), ContentAlignment)
             End With
-            ContentPanel.Controls.Add(lblAnalogIn)
+            Panel1.Controls.Add(lblAnalogIn)
 
             txtAnalogIn = New System.Windows.Forms.TextBox()
             With txtAnalogIn
@@ -107,7 +107,7 @@ Partial Public Class FrmMain
                 .TextAlign = CType(IntConstants.GetInteger(8692), HorizontalAlignment)
                 .ReadOnly = IntConstants.GetInteger(8696) <> 0
             End With
-            ContentPanel.Controls.Add(txtAnalogIn)
+            Panel1.Controls.Add(txtAnalogIn)
             ' The array is indexed by the loop index, so it must have a slot for every value the
             ' loop reaches or this throws.
             _controlsGroupTwo(index) = txtAnalogIn
@@ -126,7 +126,7 @@ Partial Public Class FrmMain
             End With
             ' Every minus button shares this handler, and every plus button shares the other.
             AddHandler btnMinus.Click, AddressOf OnPrimaryButtonClick
-            ContentPanel.Controls.Add(btnMinus)
+            Panel1.Controls.Add(btnMinus)
 
             btnPlus = New System.Windows.Forms.Button()
             With btnPlus
@@ -139,7 +139,7 @@ Partial Public Class FrmMain
                 .Tag = index.ToString
             End With
             AddHandler btnPlus.Click, AddressOf OnSecondaryButtonClick
-            ContentPanel.Controls.Add(btnPlus)
+            Panel1.Controls.Add(btnPlus)
 
             txtAnalogOutValue = New System.Windows.Forms.TextBox()
             With txtAnalogOutValue
@@ -151,7 +151,7 @@ Partial Public Class FrmMain
                 .Left = index * .Width + IntConstants.GetInteger(8744)
                 .Top = IntConstants.GetInteger(8748)
             End With
-            ContentPanel.Controls.Add(txtAnalogOutValue)
+            Panel1.Controls.Add(txtAnalogOutValue)
             ' This box is raised to the top of the panel's z-order, so it stays visible where
             ' controls overlap.
             txtAnalogOutValue.BringToFront()
@@ -165,7 +165,7 @@ Partial Public Class FrmMain
                 .Top = IntConstants.GetInteger(8764)
                 .TextAlign = CType(IntConstants.GetInteger(8768), HorizontalAlignment)
             End With
-            ContentPanel.Controls.Add(txtAnalogOutUnit)
+            Panel1.Controls.Add(txtAnalogOutUnit)
 
             txtAnalogOutText = New System.Windows.Forms.TextBox()
             With txtAnalogOutText
@@ -176,38 +176,38 @@ Partial Public Class FrmMain
                 .TextAlign = CType(IntConstants.GetInteger(8784), HorizontalAlignment)
                 .ReadOnly = IntConstants.GetInteger(8788) <> 0
             End With
-            ContentPanel.Controls.Add(txtAnalogOutText)
+            Panel1.Controls.Add(txtAnalogOutText)
         Next
 
-        ' These labels are placed relative to ContentPanel.Top, so moving the panel moves them
+        ' These labels are placed relative to Panel1.Top, so moving the panel moves them
         ' too.
-        FifthValueLabel.Top = ContentPanel.Top + IntConstants.GetInteger(8800)
-        ContentCaptionLabel.Top = ContentPanel.Top + IntConstants.GetInteger(8804)
-        FourthValueLabel.Top = ContentPanel.Top + IntConstants.GetInteger(8808)
-        ThirdValueLabel.Top = ContentPanel.Top + IntConstants.GetInteger(8812)
+        LblAdcCount.Top = Panel1.Top + IntConstants.GetInteger(8800)
+        LblScaleFactor.Top = Panel1.Top + IntConstants.GetInteger(8804)
+        LblHardwareOffsets.Top = Panel1.Top + IntConstants.GetInteger(8808)
+        LblFinalReading.Top = Panel1.Top + IntConstants.GetInteger(8812)
 
         ' These calls come after the row loop, so every per-channel control already sits in
-        ' ContentPanel.
+        ' Panel1.
         Call LoadControlArrays()
         InitializeButtonArrays()
 
         ' Removing the page only hides it. The TabPage object still exists and can be added back
         ' later.
-        MainTabControl.TabPages.Remove(InsertedTabPage)
+        TabControl1.TabPages.Remove(TabPageConfiguration)
 
         ' Clear the charts
-        SecondChart.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh1to8.Series(StringConstants.GetString(2278)).Points.Clear()
         ' Every chart uses the same series name. Looking a series up by a name that does not exist
         ' throws, not returns Nothing.
-        FirstChart.Series(StringConstants.GetString(2278)).Points.Clear()
-        ThirdChart.Series(StringConstants.GetString(2278)).Points.Clear()
-        FourthChart.Series(StringConstants.GetString(2278)).Points.Clear()
-        Chart02.Series(StringConstants.GetString(2278)).Points.Clear()
-        Chart01.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh9to16.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh17to24.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh25to32.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh33to40.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh41to48.Series(StringConstants.GetString(2278)).Points.Clear()
 
         ' With a fixed Minimum and Maximum the axis no longer scales itself to the data. Interval
         ' sets the label and grid step, for example 0 to 100 with step 20 gives six labels.
-        With SecondChart.ChartAreas(IntConstants.GetInteger(8816)).AxisY
+        With ChartCh1to8.ChartAreas(IntConstants.GetInteger(8816)).AxisY
             .Minimum = IntConstants.GetDouble(8820)
             .Maximum = IntConstants.GetDouble(8828)
             .Interval = IntConstants.GetDouble(8836)
@@ -217,7 +217,7 @@ Partial Public Class FrmMain
 
         ' The X axis is fixed the same way, so the visible range stays constant while points are
         ' added.
-        With SecondChart.ChartAreas(IntConstants.GetInteger(8848)).AxisX
+        With ChartCh1to8.ChartAreas(IntConstants.GetInteger(8848)).AxisX
             .Minimum = IntConstants.GetDouble(8852)
             .Maximum = IntConstants.GetDouble(8860)
             .Interval = IntConstants.GetDouble(8868)
@@ -225,7 +225,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(8876), StringAlignment)
         End With
 
-        With FirstChart.ChartAreas(IntConstants.GetInteger(8880)).AxisY
+        With ChartCh9to16.ChartAreas(IntConstants.GetInteger(8880)).AxisY
             .Minimum = IntConstants.GetDouble(8884)
             .Maximum = IntConstants.GetDouble(8892)
             .Interval = IntConstants.GetDouble(8900)
@@ -233,7 +233,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(8908), StringAlignment)
         End With
 
-        With FirstChart.ChartAreas(IntConstants.GetInteger(8912)).AxisX
+        With ChartCh9to16.ChartAreas(IntConstants.GetInteger(8912)).AxisX
             .Minimum = IntConstants.GetDouble(8916)
             .Maximum = IntConstants.GetDouble(8924)
             .Interval = IntConstants.GetDouble(8932)
@@ -241,7 +241,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(8940), StringAlignment)
         End With
 
-        With ThirdChart.ChartAreas(IntConstants.GetInteger(8944)).AxisY
+        With ChartCh17to24.ChartAreas(IntConstants.GetInteger(8944)).AxisY
             .Minimum = IntConstants.GetDouble(8948)
             .Maximum = IntConstants.GetDouble(8956)
             .Interval = IntConstants.GetDouble(8964)
@@ -249,7 +249,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(8972), StringAlignment)
         End With
 
-        With ThirdChart.ChartAreas(IntConstants.GetInteger(8976)).AxisX
+        With ChartCh17to24.ChartAreas(IntConstants.GetInteger(8976)).AxisX
             .Minimum = IntConstants.GetDouble(8980)
             .Maximum = IntConstants.GetDouble(8988)
             .Interval = IntConstants.GetDouble(8996)
@@ -257,7 +257,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9004), StringAlignment)
         End With
 
-        With FourthChart.ChartAreas(IntConstants.GetInteger(9008)).AxisY
+        With ChartCh25to32.ChartAreas(IntConstants.GetInteger(9008)).AxisY
             .Minimum = IntConstants.GetDouble(9012)
             .Maximum = IntConstants.GetDouble(9020)
             .Interval = IntConstants.GetDouble(9028)
@@ -265,7 +265,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9036), StringAlignment)
         End With
 
-        With FourthChart.ChartAreas(IntConstants.GetInteger(9040)).AxisX
+        With ChartCh25to32.ChartAreas(IntConstants.GetInteger(9040)).AxisX
             .Minimum = IntConstants.GetDouble(9044)
             .Maximum = IntConstants.GetDouble(9052)
             .Interval = IntConstants.GetDouble(9060)
@@ -273,7 +273,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9068), StringAlignment)
         End With
 
-        With Chart02.ChartAreas(IntConstants.GetInteger(9072)).AxisY
+        With ChartCh33to40.ChartAreas(IntConstants.GetInteger(9072)).AxisY
             .Minimum = IntConstants.GetDouble(9076)
             .Maximum = IntConstants.GetDouble(9084)
             .Interval = IntConstants.GetDouble(9092)
@@ -281,7 +281,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9100), StringAlignment)
         End With
 
-        With Chart02.ChartAreas(IntConstants.GetInteger(9104)).AxisX
+        With ChartCh33to40.ChartAreas(IntConstants.GetInteger(9104)).AxisX
             .Minimum = IntConstants.GetDouble(9108)
             .Maximum = IntConstants.GetDouble(9116)
             .Interval = IntConstants.GetDouble(9124)
@@ -289,7 +289,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9132), StringAlignment)
         End With
 
-        With Chart01.ChartAreas(IntConstants.GetInteger(9136)).AxisY
+        With ChartCh41to48.ChartAreas(IntConstants.GetInteger(9136)).AxisY
             .Minimum = IntConstants.GetDouble(9140)
             .Maximum = IntConstants.GetDouble(9148)
             .Interval = IntConstants.GetDouble(9156)
@@ -297,7 +297,7 @@ Partial Public Class FrmMain
             .TitleAlignment = CType(IntConstants.GetInteger(9164), StringAlignment)
         End With
 
-        With Chart01.ChartAreas(IntConstants.GetInteger(9168)).AxisX
+        With ChartCh41to48.ChartAreas(IntConstants.GetInteger(9168)).AxisX
             .Minimum = IntConstants.GetDouble(9172)
             .Maximum = IntConstants.GetDouble(9180)
             .Interval = IntConstants.GetDouble(9188)

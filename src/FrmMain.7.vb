@@ -15,7 +15,7 @@ Partial Public Class FrmMain
         ' 45 to 99 and 145 to 199 are never filled.
         For i As Integer = 8000 To 8044
             ' Find also searches nested containers, and only the first match is kept.
-            TheControls = FirstTabPage.Controls.Find("CheckSet" & i.ToString, True)
+            TheControls = TabPageProbe1to16.Controls.Find("CheckSet" & i.ToString, True)
             If TheControls.Count < 1 Then
                 Message = "CheckSet not found: " & i.ToString
                 ErrorLog.WriteEntry(Message)
@@ -27,7 +27,7 @@ Partial Public Class FrmMain
         For i As Integer = 8100 To 8144
             ' Unlike the first loop, this loop and the next stop at the first missing control, so
             ' later slots for that tab stay unset.
-            TheControls = ThirdTabPage.Controls.Find("CheckSet" & i.ToString, True)
+            TheControls = TabPageProbe17to32.Controls.Find("CheckSet" & i.ToString, True)
             If TheControls.Count < 1 Then
                 Message = "CheckSet not found: " & i.ToString
                 ErrorLog.WriteEntry(Message)
@@ -37,7 +37,7 @@ Partial Public Class FrmMain
         Next i
 
         For i As Integer = 8200 To 8244
-            TheControls = TabPage01.Controls.Find("CheckSet" & i.ToString, True)
+            TheControls = TabPageProbe33to48.Controls.Find("CheckSet" & i.ToString, True)
             If TheControls.Count < 1 Then
                 Message = "CheckSet not found: " & i.ToString
                 ErrorLog.WriteEntry(Message)
@@ -49,58 +49,56 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub InitializeButtonArrays()
-        ' Fields 1 to 12 are stored in reverse order, so slot i holds FieldTextBox(13 - i), and
-        ' slot 16 holds FieldTextBox28. Both arrays need at least 32 slots.
-        _controlsGroupThree(0) = TextBox17
-        _controlsGroupThree(1) = FieldTextBox12
-        _controlsGroupThree(2) = FieldTextBox11
-        _controlsGroupThree(3) = FieldTextBox10
-        _controlsGroupThree(4) = FieldTextBox09
-        _controlsGroupThree(5) = FieldTextBox08
-        _controlsGroupThree(6) = FieldTextBox07
-        _controlsGroupThree(7) = FieldTextBox06
-        _controlsGroupThree(8) = FieldTextBox05
-        _controlsGroupThree(9) = FieldTextBox04
-        _controlsGroupThree(10) = FieldTextBox03
-        _controlsGroupThree(11) = FieldTextBox02
-        _controlsGroupThree(12) = FieldTextBox01
-        _controlsGroupThree(13) = TextBox20
-        _controlsGroupThree(14) = TextBox19
-        _controlsGroupThree(15) = TextBox18
-        _controlsGroupThree(16) = FieldTextBox28
-        _controlsGroupThree(17) = FieldTextBox27
-        _controlsGroupThree(18) = FieldTextBox26
-        _controlsGroupThree(19) = FieldTextBox25
-        _controlsGroupThree(20) = FieldTextBox24
-        _controlsGroupThree(21) = FieldTextBox23
-        _controlsGroupThree(22) = FieldTextBox22
-        _controlsGroupThree(23) = FieldTextBox21
-        _controlsGroupThree(24) = FieldTextBox20
-        _controlsGroupThree(25) = FieldTextBox19
-        _controlsGroupThree(26) = FieldTextBox18
-        _controlsGroupThree(27) = FieldTextBox17
-        _controlsGroupThree(28) = FieldTextBox16
-        _controlsGroupThree(29) = FieldTextBox15
-        _controlsGroupThree(30) = FieldTextBox14
-        _controlsGroupThree(31) = FieldTextBox13
+        ' Slot i holds digital input i + 1. Both arrays need at least 32 slots.
+        _controlsGroupThree(0) = TxtDin1Status
+        _controlsGroupThree(1) = TxtDin2Status
+        _controlsGroupThree(2) = TxtDin3Status
+        _controlsGroupThree(3) = TxtDin4Status
+        _controlsGroupThree(4) = TxtDin5Status
+        _controlsGroupThree(5) = TxtDin6Status
+        _controlsGroupThree(6) = TxtDin7Status
+        _controlsGroupThree(7) = TxtDin8Status
+        _controlsGroupThree(8) = TxtDin9Status
+        _controlsGroupThree(9) = TxtDin10Status
+        _controlsGroupThree(10) = TxtDin11Status
+        _controlsGroupThree(11) = TxtDin12Status
+        _controlsGroupThree(12) = TxtDin13Status
+        _controlsGroupThree(13) = TxtDin14Status
+        _controlsGroupThree(14) = TxtDin15Status
+        _controlsGroupThree(15) = TxtDin16Status
+        _controlsGroupThree(16) = TxtDin17Status
+        _controlsGroupThree(17) = TxtDin18Status
+        _controlsGroupThree(18) = TxtDin19Status
+        _controlsGroupThree(19) = TxtDin20Status
+        _controlsGroupThree(20) = TxtDin21Status
+        _controlsGroupThree(21) = TxtDin22Status
+        _controlsGroupThree(22) = TxtDin23Status
+        _controlsGroupThree(23) = TxtDin24Status
+        _controlsGroupThree(24) = TxtDin25Status
+        _controlsGroupThree(25) = TxtDin26Status
+        _controlsGroupThree(26) = TxtDin27Status
+        _controlsGroupThree(27) = TxtDin28Status
+        _controlsGroupThree(28) = TxtDin29Status
+        _controlsGroupThree(29) = TxtDin30Status
+        _controlsGroupThree(30) = TxtDin31Status
+        _controlsGroupThree(31) = TxtDin32Status
         _checkBoxes(0) = ChkDOUT1State
-        ' Slot i holds OptionCheckBox(16 - i), and from slot 16 on, slot i holds ChkDOUT(i +
-        ' 1)State.
-        _checkBoxes(1) = OptionCheckBox15
-        _checkBoxes(2) = OptionCheckBox14
-        _checkBoxes(3) = OptionCheckBox13
-        _checkBoxes(4) = OptionCheckBox12
-        _checkBoxes(5) = OptionCheckBox11
-        _checkBoxes(6) = OptionCheckBox10
-        _checkBoxes(7) = OptionCheckBox09
-        _checkBoxes(8) = OptionCheckBox08
-        _checkBoxes(9) = OptionCheckBox07
-        _checkBoxes(10) = OptionCheckBox06
-        _checkBoxes(11) = OptionCheckBox05
-        _checkBoxes(12) = OptionCheckBox04
-        _checkBoxes(13) = OptionCheckBox03
-        _checkBoxes(14) = OptionCheckBox02
-        _checkBoxes(15) = OptionCheckBox01
+        ' Slot i holds digital output i + 1.
+        _checkBoxes(1) = ChkDout2State
+        _checkBoxes(2) = ChkDout3State
+        _checkBoxes(3) = ChkDout4State
+        _checkBoxes(4) = ChkDout5State
+        _checkBoxes(5) = ChkDout6State
+        _checkBoxes(6) = ChkDout7State
+        _checkBoxes(7) = ChkDout8State
+        _checkBoxes(8) = ChkDout9State
+        _checkBoxes(9) = ChkDout10State
+        _checkBoxes(10) = ChkDout11State
+        _checkBoxes(11) = ChkDout12State
+        _checkBoxes(12) = ChkDout13State
+        _checkBoxes(13) = ChkDout14State
+        _checkBoxes(14) = ChkDout15State
+        _checkBoxes(15) = ChkDout16State
         _checkBoxes(16) = ChkDOUT17State
         _checkBoxes(17) = ChkDOUT18State
         _checkBoxes(18) = ChkDOUT19State

@@ -9,33 +9,33 @@ Partial Public Class FrmMain
     ''' One button both connects and disconnects. Its caption is the state: each branch ends by
     ''' setting the caption that routes the next click to the other branch.
     ''' </summary>
-    Private Sub ConnectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
-        If ClearButton.Text = StringConstants.GetString(1513) Then
+    Private Sub ConnectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnConnect.Click
+        If BtnConnect.Text = StringConstants.GetString(1513) Then
             ' With no source chosen, the click does nothing and shows no message.
-            If SourceComboBox.Text = "" Then Return
-            If SourceComboBox.Text = StringConstants.GetString(10202) Then
+            If ComboSerialPorts.Text = "" Then Return
+            If ComboSerialPorts.Text = StringConstants.GetString(10202) Then
                 MsgBox(StringConstants.GetString(10810), CType(IntConstants.GetInt(9604), MsgBoxStyle), ObjectHolder.SharedValue)
                 Exit Sub
             End If
 
             ' This entry sets the state without opening a port, but still saves the choices and
             ' locks the combo boxes below.
-            If SourceComboBox.Text = StringConstants.GetString(10225) Then
+            If ComboSerialPorts.Text = StringConstants.GetString(10225) Then
                 _currentState = CType(IntConstants.GetInt(9616), DatabaseSettings.DisplayMode)
             Else
                 _currentState = CType(IntConstants.GetInt(9620), DatabaseSettings.DisplayMode)
-                If TargetComboBox.Text = StringConstants.GetString(10232) Then
+                If ComboBaudRate.Text = StringConstants.GetString(10232) Then
                     MsgBox(StringConstants.GetString(10929), CType(IntConstants.GetInt(9632), MsgBoxStyle), ObjectHolder.SharedValue)
                     Exit Sub
                 End If
                 Try
                     With _serialPort
                         ' Com-Port einstellen 
-                        .PortName = SourceComboBox.Text
+                        .PortName = ComboSerialPorts.Text
                         ' CInt throws on non-numeric baud text. The Catch below handles it, and
                         ' caption and combo boxes stay as they were, so the user can correct the
                         ' value and retry.
-                        .BaudRate = CInt(TargetComboBox.Text)
+                        .BaudRate = CInt(ComboBaudRate.Text)
                         .Parity = CType(IntConstants.GetInt(9636), Parity)
                         .StopBits = CType(IntConstants.GetInt(9640), StopBits)
                         .DataBits = IntConstants.GetInt(9644)
@@ -49,10 +49,10 @@ Partial Public Class FrmMain
                     _readerThread = New Thread(AddressOf ReadSerialData)
                     _readerThread.IsBackground = IntConstants.GetInt(9660) <> 0
                     _readerThread.Start() ' Empfangsthread starten
-                    RefreshTimer.Enabled = IntConstants.GetInt(9664) <> 0
+                    Timer1.Enabled = IntConstants.GetInt(9664) <> 0
                 Catch ex As Exception
                     DatabaseSettings.IsArlEnabled = IntConstants.GetInt(9668) <> 0
-                    RefreshTimer.Enabled = IntConstants.GetInt(9672) <> 0
+                    Timer1.Enabled = IntConstants.GetInt(9672) <> 0
                     ' Err.Number and Err.Description are filled from the caught exception.
                     MsgBox(Formatter.Concat(StringConstants.GetString(11012), CStr(Err.Number), StringConstants.GetString(11071), Err.Description), CType(IntConstants.GetInt(9676), MsgBoxStyle), ObjectHolder.SharedValue)
                     Exit Sub
@@ -61,27 +61,27 @@ Partial Public Class FrmMain
             ' Reached only after a successful open or the no-port entry, so failed connections are
             ' never saved as the last choice.
             _configFlagSix = IntConstants.GetInt(9680) <> 0
-            SaveSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10357), SourceComboBox.Text)
-            SaveSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10374), TargetComboBox.Text)
-            SourceComboBox.Enabled = IntConstants.GetInt(9684) <> 0
-            TargetComboBox.Enabled = IntConstants.GetInt(9688) <> 0
-            ClearButton.Text = StringConstants.GetString(11078)
+            SaveSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10357), ComboSerialPorts.Text)
+            SaveSetting(Application.ProductName, StringConstants.GetString(10332), StringConstants.GetString(10374), ComboBaudRate.Text)
+            ComboSerialPorts.Enabled = IntConstants.GetInt(9684) <> 0
+            ComboBaudRate.Enabled = IntConstants.GetInt(9688) <> 0
+            BtnConnect.Text = StringConstants.GetString(11078)
         Else
             DatabaseSettings.IsArlEnabled = IntConstants.GetInt(9692) <> 0
-            RefreshTimer.Enabled = IntConstants.GetInt(9696) <> 0
+            Timer1.Enabled = IntConstants.GetInt(9696) <> 0
             ' The flag and timer are reset before the port closes.
             _serialPort.Close()
-            SourceComboBox.Enabled = IntConstants.GetInt(9700) <> 0
-            TargetComboBox.Enabled = IntConstants.GetInt(9704) <> 0
-            DetailsGroup.Enabled = IntConstants.GetInt(9708) <> 0
-            GroupControls.Enabled = IntConstants.GetInt(9712) <> 0
-            ButtonSend.Enabled = IntConstants.GetInt(9716) <> 0
-            ApplyButton.Enabled = IntConstants.GetInt(9720) <> 0
-            AddButton.Enabled = IntConstants.GetInt(9724) <> 0
-            DetailsGroup.Text = StringConstants.GetString(955)
-            DetailsHeaderLabel.Text = StringConstants.GetString(11099)
-            InputTextBox.Text = TextHolder.SharedText
-            ClearButton.Text = StringConstants.GetString(1513)
+            ComboSerialPorts.Enabled = IntConstants.GetInt(9700) <> 0
+            ComboBaudRate.Enabled = IntConstants.GetInt(9704) <> 0
+            GroupDeviceInfo.Enabled = IntConstants.GetInt(9708) <> 0
+            GroupDispResolution.Enabled = IntConstants.GetInt(9712) <> 0
+            BtnModeSelect.Enabled = IntConstants.GetInt(9716) <> 0
+            BtnReadOffsets.Enabled = IntConstants.GetInt(9720) <> 0
+            BtnApplyOffsets.Enabled = IntConstants.GetInt(9724) <> 0
+            GroupDeviceInfo.Text = StringConstants.GetString(955)
+            LblInductiveProbeChannels.Text = StringConstants.GetString(11099)
+            TxtDeviceTitle.Text = TextHolder.SharedText
+            BtnConnect.Text = StringConstants.GetString(1513)
         End If
     End Sub
 #End Region
@@ -149,36 +149,36 @@ Partial Public Class FrmMain
     End Sub
 
 #Region "Single Read/Write"
-    Private Sub SendButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSend.Click
-        If ButtonSend.Text = StringConstants.GetString(9332) Then
+    Private Sub SendButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnModeSelect.Click
+        If BtnModeSelect.Text = StringConstants.GetString(9332) Then
             SendCommand(CType(IntConstants.GetInt(9844), DatabaseSettings.ChannelIndex), StringConstants.GetString(11178))
         Else
             SendCommand(CType(IntConstants.GetInt(9848), DatabaseSettings.ChannelIndex), StringConstants.GetString(11183))
         End If
     End Sub
-    Private Sub PollTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+    Private Sub PollTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReadOffsets.Click
         ' Sends one fixed channel with no parameter, so only the short frame is written.
         SendData(CShort(IntConstants.GetInt(9852)))
     End Sub
 #End Region
 
 #Region "Combo Boxes"
-    Private Sub HideDataTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
-        ' Only the tab is removed. InsertedTabPage and its text boxes stay alive, so
+    Private Sub HideDataTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHideConfiguration.Click
+        ' Only the tab is removed. TabPageConfiguration and its text boxes stay alive, so
         ' ReadInputValues can still find them.
-        MainTabControl.TabPages.Remove(InsertedTabPage)
+        TabControl1.TabPages.Remove(TabPageConfiguration)
     End Sub
 
 #End Region
 
 #Region "Input Values"
-    Private Sub ReadInputValues(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
+    Private Sub ReadInputValues(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnApplyOffsets.Click
         Dim mValueString As String = TextHolder.SharedText
         ' The bound is computed as Integer and narrowed by CShort, which throws OverflowException
         ' outside the Short range.
         For i As Int16 = CShort(IntConstants.GetInt(9856)) To CShort(_configShortValue - IntConstants.GetInt(9860)) Step CShort(IntConstants.GetInt(9912))
             Dim sw As TextBox
-            Dim textBoxs() As Control = InsertedTabPage.Controls.Find(Joiner.Concat(StringConstants.GetString(10055), _
+            Dim textBoxs() As Control = TabPageConfiguration.Controls.Find(Joiner.Concat(StringConstants.GetString(10055), _
                                                                       i.ToString(StringConstants.GetString(9163))), IntConstants.GetInt(9864) <> 0)
             ' A missing box is logged and adds neither a value nor a separator.
             If textBoxs.Count < IntConstants.GetInt(9868) Then

@@ -16,11 +16,11 @@ Partial Public Class FrmMain
     ''' CheckedChanged fires on both the radio being cleared and the one being set, so the Checked
     ''' test lets only the newly selected range rewrite the axes.
     ''' </summary>
-    Private Sub ApplyLargeRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioRangeLarge.CheckedChanged
-        If RadioRangeLarge.Checked Then
+    Private Sub ApplyLargeRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadMicron.CheckedChanged
+        If RadMicron.Checked Then
 
             'Thiet lap gia tri max min & interval cho the He
-            With SecondChart.ChartAreas(IntConstants.GetInt(9916)).AxisY
+            With ChartCh1to8.ChartAreas(IntConstants.GetInt(9916)).AxisY
                 ' Each chart gets Minimum, Maximum and Interval from its own constant slot.
                 ' Changing one chart's scale means editing its three slots in every handler that
                 ' should change.
@@ -30,35 +30,35 @@ Partial Public Class FrmMain
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh I
-            With FirstChart.ChartAreas(IntConstants.GetInt(9944)).AxisY
+            With ChartCh9to16.ChartAreas(IntConstants.GetInt(9944)).AxisY
                 .Minimum = IntConstants.GetDouble(9948)
                 .Maximum = IntConstants.GetDouble(9956)
                 .Interval = IntConstants.GetDouble(9964)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh II
-            With ThirdChart.ChartAreas(IntConstants.GetInt(9972)).AxisY
+            With ChartCh17to24.ChartAreas(IntConstants.GetInt(9972)).AxisY
                 .Minimum = IntConstants.GetDouble(9976)
                 .Maximum = IntConstants.GetDouble(9984)
                 .Interval = IntConstants.GetDouble(9992)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh III
-            With FourthChart.ChartAreas(IntConstants.GetInt(10000)).AxisY
+            With ChartCh25to32.ChartAreas(IntConstants.GetInt(10000)).AxisY
                 .Minimum = IntConstants.GetDouble(10004)
                 .Maximum = IntConstants.GetDouble(10012)
                 .Interval = IntConstants.GetDouble(10020)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh IV
-            With Chart02.ChartAreas(IntConstants.GetInt(10028)).AxisY
+            With ChartCh33to40.ChartAreas(IntConstants.GetInt(10028)).AxisY
                 .Minimum = IntConstants.GetDouble(10032)
                 .Maximum = IntConstants.GetDouble(10040)
                 .Interval = IntConstants.GetDouble(10048)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh V
-            With Chart01.ChartAreas(IntConstants.GetInt(10056)).AxisY
+            With ChartCh41to48.ChartAreas(IntConstants.GetInt(10056)).AxisY
                 .Minimum = IntConstants.GetDouble(10060)
                 .Maximum = IntConstants.GetDouble(10068)
                 .Interval = IntConstants.GetDouble(10076)
@@ -68,48 +68,48 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub ApplyMediumRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioRangeMedium.CheckedChanged
+    Private Sub ApplyMediumRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadSubMicron.CheckedChanged
         ' Unlike the other two ranges, this one is applied only while _configFlagOne is set. With
         ' the flag clear, selecting it leaves the previous scales on all six charts.
-        If RadioRangeMedium.Checked And _configFlagOne Then
+        If RadSubMicron.Checked And _configFlagOne Then
 
             'Thiet lap gia tri max min & interval cho the He
-            With SecondChart.ChartAreas(IntConstants.GetInt(10084)).AxisY
+            With ChartCh1to8.ChartAreas(IntConstants.GetInt(10084)).AxisY
                 .Minimum = IntConstants.GetDouble(10088)
                 .Maximum = IntConstants.GetDouble(10096)
                 .Interval = IntConstants.GetDouble(10104)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh I
-            With FirstChart.ChartAreas(IntConstants.GetInt(10112)).AxisY
+            With ChartCh9to16.ChartAreas(IntConstants.GetInt(10112)).AxisY
                 .Minimum = IntConstants.GetDouble(10116)
                 .Maximum = IntConstants.GetDouble(10124)
                 .Interval = IntConstants.GetDouble(10132)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh II
-            With ThirdChart.ChartAreas(IntConstants.GetInt(10140)).AxisY
+            With ChartCh17to24.ChartAreas(IntConstants.GetInt(10140)).AxisY
                 .Minimum = IntConstants.GetDouble(10144)
                 .Maximum = IntConstants.GetDouble(10152)
                 .Interval = IntConstants.GetDouble(10160)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh III
-            With FourthChart.ChartAreas(IntConstants.GetInt(10168)).AxisY
+            With ChartCh25to32.ChartAreas(IntConstants.GetInt(10168)).AxisY
                 .Minimum = IntConstants.GetDouble(10172)
                 .Maximum = IntConstants.GetDouble(10180)
                 .Interval = IntConstants.GetDouble(10188)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh IV
-            With Chart02.ChartAreas(IntConstants.GetInt(10196)).AxisY
+            With ChartCh33to40.ChartAreas(IntConstants.GetInt(10196)).AxisY
                 .Minimum = IntConstants.GetDouble(10200)
                 .Maximum = IntConstants.GetDouble(10208)
                 .Interval = IntConstants.GetDouble(10216)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh V
-            With Chart01.ChartAreas(IntConstants.GetInt(10224)).AxisY
+            With ChartCh41to48.ChartAreas(IntConstants.GetInt(10224)).AxisY
                 .Minimum = IntConstants.GetDouble(10228)
                 .Maximum = IntConstants.GetDouble(10236)
                 .Interval = IntConstants.GetDouble(10244)
@@ -120,46 +120,46 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub ApplySmallRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstModeRadio.CheckedChanged
-        If FirstModeRadio.Checked Then
+    Private Sub ApplySmallRangeAxes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadSubSubMicron.CheckedChanged
+        If RadSubSubMicron.Checked Then
 
             'Thiet lap gia tri max min & interval cho the He
-            With SecondChart.ChartAreas(IntConstants.GetInt(10252)).AxisY
+            With ChartCh1to8.ChartAreas(IntConstants.GetInt(10252)).AxisY
                 .Minimum = IntConstants.GetDouble(10256)
                 .Maximum = IntConstants.GetDouble(10264)
                 .Interval = IntConstants.GetDouble(10272)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh I
-            With FirstChart.ChartAreas(IntConstants.GetInt(10280)).AxisY
+            With ChartCh9to16.ChartAreas(IntConstants.GetInt(10280)).AxisY
                 .Minimum = IntConstants.GetDouble(10284)
                 .Maximum = IntConstants.GetDouble(10292)
                 .Interval = IntConstants.GetDouble(10300)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh II
-            With ThirdChart.ChartAreas(IntConstants.GetInt(10308)).AxisY
+            With ChartCh17to24.ChartAreas(IntConstants.GetInt(10308)).AxisY
                 .Minimum = IntConstants.GetDouble(10312)
                 .Maximum = IntConstants.GetDouble(10320)
                 .Interval = IntConstants.GetDouble(10328)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh III
-            With FourthChart.ChartAreas(IntConstants.GetInt(10336)).AxisY
+            With ChartCh25to32.ChartAreas(IntConstants.GetInt(10336)).AxisY
                 .Minimum = IntConstants.GetDouble(10340)
                 .Maximum = IntConstants.GetDouble(10348)
                 .Interval = IntConstants.GetDouble(10356)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh IV
-            With Chart02.ChartAreas(IntConstants.GetInt(10364)).AxisY
+            With ChartCh33to40.ChartAreas(IntConstants.GetInt(10364)).AxisY
                 .Minimum = IntConstants.GetDouble(10368)
                 .Maximum = IntConstants.GetDouble(10376)
                 .Interval = IntConstants.GetDouble(10384)
             End With
 
             'Thiet lap gia tri max min & interval cho suc canh V
-            With Chart01.ChartAreas(IntConstants.GetInt(10392)).AxisY
+            With ChartCh41to48.ChartAreas(IntConstants.GetInt(10392)).AxisY
                 .Minimum = IntConstants.GetDouble(10396)
                 .Maximum = IntConstants.GetDouble(10404)
                 .Interval = IntConstants.GetDouble(10412)
@@ -176,7 +176,7 @@ Partial Public Class FrmMain
 
             If _statusMessage = StringConstants.GetString(11262) Then
                 ' The hidden page goes in at a fixed tab position taken from a constant.
-                MainTabControl.TabPages.Insert(IntConstants.GetInt(10436), InsertedTabPage)
+                TabControl1.TabPages.Insert(IntConstants.GetInt(10436), TabPageConfiguration)
             End If
             _statusMessage = ""
 
@@ -186,7 +186,7 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
+    Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' This branch only sets _configFlagThree and sends a request with an empty payload. The
         ' indicators and register string are handled only in the other branch, never on the same
         ' tick.
