@@ -17,15 +17,15 @@ Partial Public Class FrmMain
     ''' </summary>
     Private _configShortValue As Short = CShort(IntConstants.GetValue(10676))
     Private _configFlagThree As Boolean = IntConstants.GetValue(10680) <> 0
-    Private _floatValues() As Single = FloatArrayLoader.Load(IntConstants.GetValue(10684))
+    Private _floatValues() As Single = New Single(IntConstants.GetValue(10684) - 1) {}
     Private _configFlagFour As Boolean = IntConstants.GetValue(10688) <> 0
-    Private _controlsGroupOne() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10692))
-    Private _controlsGroupTwo() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10696))
-    Private _channelIndexes() As Integer = IntArrayLoader.Load(IntConstants.GetValue(10700))
+    Private _controlsGroupOne() As Control = New Control(IntConstants.GetValue(10692) - 1) {}
+    Private _controlsGroupTwo() As Control = New Control(IntConstants.GetValue(10696) - 1) {}
+    Private _channelIndexes() As Integer = New Integer(IntConstants.GetValue(10700) - 1) {}
     Private _configFlagFive As Boolean = IntConstants.GetValue(10704) <> 0
-    Private _controlsGroupThree() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10708))
-    Private _digitValues() As Integer = IntArrayLoader.Load(IntConstants.GetValue(10712))
-    Private _checkBoxes() As Control = ControlArrayLoader.Load(IntConstants.GetValue(10716))
+    Private _controlsGroupThree() As Control = New Control(IntConstants.GetValue(10708) - 1) {}
+    Private _digitValues() As Integer = New Integer(IntConstants.GetValue(10712) - 1) {}
+    Private _checkBoxes() As Control = New Control(IntConstants.GetValue(10716) - 1) {}
     Private _configFlagSix As Boolean = IntConstants.GetValue(10720) <> 0
     Private _statusMessage As String = ""
 

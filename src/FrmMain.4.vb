@@ -12,7 +12,7 @@ Partial Public Class FrmMain
 
             ' LastMessage keeps its text between passes, so a frame split across several reads is
             ' put back together here.
-            DatabaseSettings.LastMessage = Joiner.Join(DatabaseSettings.LastMessage, _serialPort.ReadExisting())
+            DatabaseSettings.LastMessage = String.Concat(DatabaseSettings.LastMessage, _serialPort.ReadExisting())
             ' Sleeping while too little has arrived keeps this loop from spinning on an idle port.
             If DatabaseSettings.LastMessage.Length < IntConstants.GetInt(7856) Then
                 Threading.Thread.Sleep(IntConstants.GetInt(7860))
@@ -57,7 +57,7 @@ Partial Public Class FrmMain
 
                             ' Show the frame on the form's thread
                             Dim setOutput As New SetTextCallback(AddressOf SetOutputText)
-                            args = ArrayFactory.NewObjects(IntConstants.GetInt(7928))
+                            args = New Object(IntConstants.GetInt(7928) - 1) {}
                             args(IntConstants.GetInt(7932)) = frame
                             ' Control.Invoke blocks this thread until the form's thread has run
                             ' the handler, so frames are shown in arrival order.
@@ -66,29 +66,29 @@ Partial Public Class FrmMain
                             Dim prefix As String = frame.Substring(IntConstants.GetInt(7936), IntConstants.GetInt(7940))
                             Dim tag As String = StringConstants.GetText(9160)
                             Dim number As Short = CShort(IntConstants.GetInt(7944))
-                            If Operators.CompareString(prefix, ErrorFormatter.Join(tag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7948) <> 0) = IntConstants.GetInt(7952) Then
+                            If Operators.CompareString(prefix, String.Concat(tag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7948) <> 0) = IntConstants.GetInt(7952) Then
                                 Dim fillControls As New SetTextCallback(AddressOf FillControlsByIndex)
-                                args = ArrayFactory.NewObjects(IntConstants.GetInt(7956))
+                                args = New Object(IntConstants.GetInt(7956) - 1) {}
                                 args(IntConstants.GetInt(7960)) = frame.Substring(IntConstants.GetInt(7964), frame.Length - IntConstants.GetInt(7968))
                                 Me.Invoke(fillControls, args)
                             Else
                                 Dim secondPrefix As String = frame.Substring(IntConstants.GetInt(7972), IntConstants.GetInt(7976))
                                 Dim secondTag As String = StringConstants.GetText(9160)
                                 number = CShort(IntConstants.GetInt(7980))
-                                If Operators.CompareString(secondPrefix, ErrorFormatter.Join(secondTag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7984) <> 0) = IntConstants.GetInt(7988) Then
+                                If Operators.CompareString(secondPrefix, String.Concat(secondTag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7984) <> 0) = IntConstants.GetInt(7988) Then
                                     Dim applyValues As New SetTextCallback(AddressOf ApplyLoadedValues)
-                                    args = ArrayFactory.NewObjects(IntConstants.GetInt(7992))
+                                    args = New Object(IntConstants.GetInt(7992) - 1) {}
                                     args(IntConstants.GetInt(7996)) = frame.Substring(IntConstants.GetInt(8000), frame.Length - IntConstants.GetInt(8004))
                                     Me.Invoke(applyValues, args)
-                                ElseIf Operators.CompareString(frame.Substring(IntConstants.GetInt(8008), IntConstants.GetInt(8012)), ErrorFormatter.Join(StringConstants.GetText(9160), DatabaseSettings.ArlSettingNames(IntConstants.GetInt(8016)), StringConstants.GetText(9168)), IntConstants.GetInt(8020) <> 0) = IntConstants.GetInt(8024) Then
+                                ElseIf Operators.CompareString(frame.Substring(IntConstants.GetInt(8008), IntConstants.GetInt(8012)), String.Concat(StringConstants.GetText(9160), DatabaseSettings.ArlSettingNames(IntConstants.GetInt(8016)), StringConstants.GetText(9168)), IntConstants.GetInt(8020) <> 0) = IntConstants.GetInt(8024) Then
                                     Dim fillControlsAlt As New SetTextCallback(AddressOf FillControlsByIndexAlt)
-                                    args = ArrayFactory.NewObjects(IntConstants.GetInt(8028))
+                                    args = New Object(IntConstants.GetInt(8028) - 1) {}
                                     args(IntConstants.GetInt(8032)) = frame.Substring(IntConstants.GetInt(8036), frame.Length - IntConstants.GetInt(8040))
                                     Me.Invoke(fillControlsAlt, args)
                                 Else
                                     ' Frames with this prefix are dropped before the log branch,
                                     ' so they never reach the error log.
-                                    If Operators.CompareString(frame.Substring(IntConstants.GetInt(8044), IntConstants.GetInt(8048)), ErrorFormatter.Join(StringConstants.GetText(9160), DatabaseSettings.ArlSettingNames(IntConstants.GetInt(8052)), StringConstants.GetText(9168)), IntConstants.GetInt(8056) <> 0) = IntConstants.GetInt(8060) Then
+                                    If Operators.CompareString(frame.Substring(IntConstants.GetInt(8044), IntConstants.GetInt(8048)), String.Concat(StringConstants.GetText(9160), DatabaseSettings.ArlSettingNames(IntConstants.GetInt(8052)), StringConstants.GetText(9168)), IntConstants.GetInt(8056) <> 0) = IntConstants.GetInt(8060) Then
                                         Continue While
                                     End If
                                     If Operators.CompareString(frame.Substring(IntConstants.GetInt(8064), IntConstants.GetInt(8068)), StringConstants.GetText(9171), IntConstants.GetInt(8072) <> 0) = IntConstants.GetInt(8076) Then
@@ -97,7 +97,7 @@ Partial Public Class FrmMain
                                         ' dropped with no display and no log entry.
                                         If Operators.CompareString(frame, Nothing, IntConstants.GetInt(8080) <> 0) <> IntConstants.GetInt(8084) Then
                                             Dim showChunks As New SetTextCallback(AddressOf ShowChunksInTextBoxes)
-                                            args = ArrayFactory.NewObjects(IntConstants.GetInt(8088))
+                                            args = New Object(IntConstants.GetInt(8088) - 1) {}
                                             args(IntConstants.GetInt(8092)) = frame
                                             Me.Invoke(showChunks, args)
                                         End If
@@ -105,13 +105,13 @@ Partial Public Class FrmMain
                                         frame = ExtractValueAfter(frame, StringConstants.GetText(9180))
                                         If Operators.CompareString(frame, Nothing, IntConstants.GetInt(8112) <> 0) <> IntConstants.GetInt(8116) Then
                                             Dim handleMessageNow As New SetTextCallback(AddressOf HandleMessage)
-                                            args = ArrayFactory.NewObjects(IntConstants.GetInt(8120))
+                                            args = New Object(IntConstants.GetInt(8120) - 1) {}
                                             args(IntConstants.GetInt(8124)) = frame
                                             Me.Invoke(handleMessageNow, args)
                                         End If
                                     Else
                                         ' Unknown frame: write it to the error log
-                                        Dim logText As String = Joiner.Join(StringConstants.GetText(9189), frame)
+                                        Dim logText As String = String.Concat(StringConstants.GetText(9189), frame)
                                         ' Only frames that match no known prefix are written here.
                                         ErrorLog.WriteEntry(logText)
                                     End If
@@ -146,7 +146,7 @@ Partial Public Class FrmMain
                 Else
                     ' A non-numeric item leaves its slot with its earlier value, but the index
                     ' still advances so later items keep their positions.
-                    Dim logText As String = Formatter.Join(StringConstants.GetText(9252), (index + IntConstants.GetInt(8152)).ToString(), StringConstants.GetText(9301), item)
+                    Dim logText As String = String.Concat(StringConstants.GetText(9252), (index + IntConstants.GetInt(8152)).ToString(), StringConstants.GetText(9301), item)
                     ErrorLog.WriteEntry(logText)
                 End If
                 index = CShort(index + IntConstants.GetInt(8156))
@@ -265,7 +265,7 @@ Partial Public Class FrmMain
                     ' the group caption.
                     rest = SplitAtDelimiter(rest, field)
                     TxtDeviceTitle.Text = field
-                    GroupDeviceInfo.Text = Joiner.Join(StringConstants.GetText(9352), rest)
+                    GroupDeviceInfo.Text = String.Concat(StringConstants.GetText(9352), rest)
                 Case 1
                     rest = SplitAtDelimiter(rest, field)
                     ' A non-numeric item is skipped and leaves subCode unchanged.

@@ -34,7 +34,7 @@ Partial Public Class FrmMain
             Do Until cRawValue = Nothing
 
                 'Set the right textbox
-                tbActuelebox = ControlConverter.ToTextBox(_controlsGroupTwo(icount))
+                tbActuelebox = CType(_controlsGroupTwo(icount), TextBox)
 
                 'Get the actual string that we want from raw string
                 cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
@@ -46,7 +46,7 @@ Partial Public Class FrmMain
 
                         tbActuelebox.Text = fsvalue.ToString(StringConstants.GetString(9389))
                     Else
-                        cMessage = Formatter.Format(StringConstants.GetString(9252), (icount + IntConstants.GetValue(8320)).ToString, StringConstants.GetString(9301), fcDummy)
+                        cMessage = String.Concat(StringConstants.GetString(9252), (icount + IntConstants.GetValue(8320)).ToString, StringConstants.GetString(9301), fcDummy)
                         ErrorLog.WriteEntry(cMessage)
                         tbActuelebox.Text = StringConstants.GetString(9392)
 
@@ -86,18 +86,18 @@ Partial Public Class FrmMain
         cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
         TxtDeviceTitle.Text = fcDummy
         cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
-        GroupDeviceInfo.Text = Joiner.Join(StringConstants.GetString(9352), fcDummy)
+        GroupDeviceInfo.Text = String.Concat(StringConstants.GetString(9352), fcDummy)
         TxtDeviceInfo.Text = cRawValue
 
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9397)))
         Dim cMessage As String
         If iPos >= IntConstants.GetValue(8368) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8372), IntConstants.GetValue(8376))) Then
-                LblInductiveProbeChannels.Text = Joiner.Join(StringConstants.GetString(9404), cRawValue.Substring(iPos + IntConstants.GetValue(8380), IntConstants.GetValue(8384)))
+                LblInductiveProbeChannels.Text = String.Concat(StringConstants.GetString(9404), cRawValue.Substring(iPos + IntConstants.GetValue(8380), IntConstants.GetValue(8384)))
             End If
         Else
             LblInductiveProbeChannels.Text = StringConstants.GetString(9457)
-            cMessage = Joiner.Join(StringConstants.GetString(9512), cRawValue)
+            cMessage = String.Concat(StringConstants.GetString(9512), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
@@ -105,12 +105,12 @@ Partial Public Class FrmMain
         If iPos >= IntConstants.GetValue(8388) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8392), IntConstants.GetValue(8396))) Then
                 _intCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404))))
-                LblEncoderChannels.Text = Joiner.Join(StringConstants.GetString(9582), _intCount.ToString)
+                LblEncoderChannels.Text = String.Concat(StringConstants.GetString(9582), _intCount.ToString)
             End If
         Else
             _intCount = CShort(IntConstants.GetValue(8408))
             LblEncoderChannels.Text = StringConstants.GetString(9619)
-            cMessage = Joiner.Join(StringConstants.GetString(9658), cRawValue)
+            cMessage = String.Concat(StringConstants.GetString(9658), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
@@ -121,7 +121,7 @@ Partial Public Class FrmMain
             End If
         Else
             _offsetC = CShort(IntConstants.GetValue(8432))
-            cMessage = Joiner.Join(StringConstants.GetString(9728), cRawValue)
+            cMessage = String.Concat(StringConstants.GetString(9728), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
@@ -132,22 +132,22 @@ Partial Public Class FrmMain
             End If
         Else
             _offsetD = CShort(IntConstants.GetValue(8456))
-            cMessage = Joiner.Join(StringConstants.GetString(9798), cRawValue)
+            cMessage = String.Concat(StringConstants.GetString(9798), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
-        LblDigitalInputsOutputs.Text = Formatter.Format(StringConstants.GetString(9861), _offsetC.ToString, StringConstants.GetString(9886), _offsetD.ToString)
+        LblDigitalInputsOutputs.Text = String.Concat(StringConstants.GetString(9861), _offsetC.ToString, StringConstants.GetString(9886), _offsetD.ToString)
 
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9917)))
         If iPos >= IntConstants.GetValue(8460) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8464), IntConstants.GetValue(8468))) Then
                 _offsetE = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476))))
-                LblTemperatureChannels.Text = Joiner.Join(StringConstants.GetString(9924), _offsetE.ToString)
+                LblTemperatureChannels.Text = String.Concat(StringConstants.GetString(9924), _offsetE.ToString)
             End If
         Else
             _offsetE = CShort(IntConstants.GetValue(8480))
             LblTemperatureChannels.Text = StringConstants.GetString(9957)
-            cMessage = Joiner.Join(StringConstants.GetString(9992), cRawValue)
+            cMessage = String.Concat(StringConstants.GetString(9992), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
@@ -172,16 +172,16 @@ Partial Public Class FrmMain
                 If cRawValue = Nothing Then Exit For
 
                 'Find the textbox we need to display the value in
-                Dim tbbox() As Control = Panel1.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8504) <> 0)
+                Dim tbbox() As Control = Panel1.Controls.Find(String.Concat(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8504) <> 0)
 
                 'Check if we found the textbox and only display if we found one
                 If tbbox.Count < IntConstants.GetValue(8508) Then
-                    cMessage = Joiner.Join(StringConstants.GetString(10074), iCount.ToString(StringConstants.GetString(9163)))
+                    cMessage = String.Concat(StringConstants.GetString(10074), iCount.ToString(StringConstants.GetString(9163)))
                     ErrorLog.WriteEntry(cMessage)
                 Else
 
                     'Cast the textobj to textbox
-                    tbActuelebox = ControlConverter.ToTextBox(tbbox(IntConstants.GetValue(8512)))
+                    tbActuelebox = CType(tbbox(IntConstants.GetValue(8512)), TextBox)
 
                     'Get the actual string that we want from raw string
                     cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
@@ -194,7 +194,7 @@ Partial Public Class FrmMain
 
                             tbActuelebox.Text = fsvalue.ToString(StringConstants.GetString(9389))
                         Else
-                            cMessage = Formatter.Format(StringConstants.GetString(10145), iCount.ToString, StringConstants.GetString(9301), fcDummy)
+                            cMessage = String.Concat(StringConstants.GetString(10145), iCount.ToString, StringConstants.GetString(9301), fcDummy)
                             ErrorLog.WriteEntry(cMessage)
                         End If
 
@@ -225,12 +225,12 @@ Partial Public Class FrmMain
             'Loop just as long as the data string contains data
             For iCount = IntConstants.GetValue(8532) To _configShortValue - IntConstants.GetValue(8536) Step IntConstants.GetValue(8568)
                 If cRawValue = Nothing Then Exit For
-                Dim tbbox() As Control = Panel1.Controls.Find(Joiner.Join(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8548) <> 0)
+                Dim tbbox() As Control = Panel1.Controls.Find(String.Concat(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8548) <> 0)
                 If tbbox.Count < IntConstants.GetValue(8552) Then
-                    cMessage = Joiner.Join(StringConstants.GetString(10074), iCount.ToString(StringConstants.GetString(9163)))
+                    cMessage = String.Concat(StringConstants.GetString(10074), iCount.ToString(StringConstants.GetString(9163)))
                     ErrorLog.WriteEntry(cMessage)
                 Else
-                    tbActuelebox = ControlConverter.ToTextBox(tbbox(IntConstants.GetValue(8556)))
+                    tbActuelebox = CType(tbbox(IntConstants.GetValue(8556)), TextBox)
                     cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
 
                     If fcDummy.Trim <> "" Then
@@ -240,7 +240,7 @@ Partial Public Class FrmMain
 
                             tbActuelebox.Text = fsvalue.ToString(StringConstants.GetString(9389))
                         Else
-                            cMessage = Formatter.Format(StringConstants.GetString(10145), iCount.ToString, StringConstants.GetString(9301), fcDummy)
+                            cMessage = String.Concat(StringConstants.GetString(10145), iCount.ToString, StringConstants.GetString(9301), fcDummy)
                             ErrorLog.WriteEntry(cMessage)
                         End If
 
@@ -295,7 +295,7 @@ Partial Public Class FrmMain
             Try
                 _serialPort.Close()
             Catch ex As Exception
-                Dim cError As String = ErrorFormatter.Format(CStr(Err.Number), StringConstants.GetString(10199), Err.Description)
+                Dim cError As String = String.Concat(CStr(Err.Number), StringConstants.GetString(10199), Err.Description)
                 ErrorLog.WriteEntry(cError)
             End Try
         End If

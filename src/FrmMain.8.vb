@@ -54,7 +54,7 @@ Partial Public Class FrmMain
                     DatabaseSettings.IsArlEnabled = IntConstants.GetInt(9668) <> 0
                     Timer1.Enabled = IntConstants.GetInt(9672) <> 0
                     ' Err.Number and Err.Description are filled from the caught exception.
-                    MsgBox(Formatter.Concat(StringConstants.GetString(11012), CStr(Err.Number), StringConstants.GetString(11071), Err.Description), CType(IntConstants.GetInt(9676), MsgBoxStyle), ObjectHolder.SharedValue)
+                    MsgBox(String.Concat(StringConstants.GetString(11012), CStr(Err.Number), StringConstants.GetString(11071), Err.Description), CType(IntConstants.GetInt(9676), MsgBoxStyle), ObjectHolder.SharedValue)
                     Exit Sub
                 End Try
             End If
@@ -98,31 +98,31 @@ Partial Public Class FrmMain
                     If parameter = "" Then
                         ' An empty parameter sends the short three-part frame. Otherwise a
                         ' five-part frame adds a separator and the parameter.
-                        _serialPort.Write(ErrorFormatter.Concat(StringConstants.GetString(9160), channel.ToString(StringConstants.GetString(9163)), StringConstants.GetString(11156)))
+                        _serialPort.Write(String.Concat(StringConstants.GetString(9160), channel.ToString(StringConstants.GetString(9163)), StringConstants.GetString(11156)))
                         Exit Select
                     End If
-                    parts = ArrayFactory.CreateStrings(IntConstants.GetInt(9744))
+                    parts = New String(IntConstants.GetInt(9744) - 1) {}
                     parts(IntConstants.GetInt(9748)) = StringConstants.GetString(9160)
                     parts(IntConstants.GetInt(9752)) = channel.ToString(StringConstants.GetString(9163))
                     parts(IntConstants.GetInt(9756)) = StringConstants.GetString(9168)
                     parts(IntConstants.GetInt(9760)) = parameter
                     parts(IntConstants.GetInt(9764)) = StringConstants.GetString(11161)
-                    _serialPort.Write(ArrayJoiner.Concat(parts))
+                    _serialPort.Write(String.Concat(parts))
                     Exit Select
                 End If
                 ' The offset channel must fall inside ArlSettingNames, or this throws
                 ' IndexOutOfRangeException.
                 settingName = DatabaseSettings.ArlSettingNames(channel - IntConstants.GetInt(9768))
                 If parameter = "" Then
-                    _serialPort.Write(ErrorFormatter.Concat(StringConstants.GetString(9160), settingName, StringConstants.GetString(11156)))
+                    _serialPort.Write(String.Concat(StringConstants.GetString(9160), settingName, StringConstants.GetString(11156)))
                 Else
-                    parts = ArrayFactory.CreateStrings(IntConstants.GetInt(9780))
+                    parts = New String(IntConstants.GetInt(9780) - 1) {}
                     parts(IntConstants.GetInt(9784)) = StringConstants.GetString(9160)
                     parts(IntConstants.GetInt(9788)) = settingName
                     parts(IntConstants.GetInt(9792)) = StringConstants.GetString(9168)
                     parts(IntConstants.GetInt(9796)) = parameter
                     parts(IntConstants.GetInt(9800)) = StringConstants.GetString(11161)
-                    _serialPort.Write(ArrayJoiner.Concat(parts))
+                    _serialPort.Write(String.Concat(parts))
                 End If
             Case 2
             Case 3
@@ -136,15 +136,15 @@ Partial Public Class FrmMain
     Private Sub SendCommand(ByVal command As DatabaseSettings.ChannelIndex, Optional ByVal parameter As String = "")
         Dim intDaq As Integer = CInt(command)
         If parameter = "" Then
-            _serialPort.Write(ErrorFormatter.Concat(StringConstants.GetString(11164), intDaq.ToString(StringConstants.GetString(9163)), StringConstants.GetString(11173)))
+            _serialPort.Write(String.Concat(StringConstants.GetString(11164), intDaq.ToString(StringConstants.GetString(9163)), StringConstants.GetString(11173)))
         Else
-            Dim parts As String() = ArrayFactory.CreateStrings(IntConstants.GetInt(9812))
+            Dim parts As String() = New String(IntConstants.GetInt(9812) - 1) {}
             parts(IntConstants.GetInt(9816)) = StringConstants.GetString(11164)
             parts(IntConstants.GetInt(9820)) = intDaq.ToString(StringConstants.GetString(9163))
             parts(IntConstants.GetInt(9824)) = StringConstants.GetString(10196)
             parts(IntConstants.GetInt(9828)) = parameter
             parts(IntConstants.GetInt(9832)) = StringConstants.GetString(11173)
-            _serialPort.Write(ArrayJoiner.Concat(parts))
+            _serialPort.Write(String.Concat(parts))
         End If
     End Sub
 
@@ -178,32 +178,32 @@ Partial Public Class FrmMain
         ' outside the Short range.
         For i As Int16 = CShort(IntConstants.GetInt(9856)) To CShort(_configShortValue - IntConstants.GetInt(9860)) Step CShort(IntConstants.GetInt(9912))
             Dim sw As TextBox
-            Dim textBoxs() As Control = TabPageConfiguration.Controls.Find(Joiner.Concat(StringConstants.GetString(10055), _
+            Dim textBoxs() As Control = TabPageConfiguration.Controls.Find(String.Concat(StringConstants.GetString(10055), _
                                                                       i.ToString(StringConstants.GetString(9163))), IntConstants.GetInt(9864) <> 0)
             ' A missing box is logged and adds neither a value nor a separator.
             If textBoxs.Count < IntConstants.GetInt(9868) Then
-                Dim s As String = Joiner.Concat(StringConstants.GetString(10074), _
+                Dim s As String = String.Concat(StringConstants.GetString(10074), _
                 i.ToString(StringConstants.GetString(9163)))
                 ErrorLog.WriteEntry(s)
             Else
-                sw = ControlConverter.ToTextBox(textBoxs(IntConstants.GetInt(9872)))
+                sw = CType(textBoxs(IntConstants.GetInt(9872)), TextBox)
                 ' In VB a string compared to Nothing is treated as empty, so blank or
                 ' whitespace-only boxes take this branch.
                 If sw.Text.Trim = Nothing Then
-                    mValueString = Joiner.Concat(mValueString, StringConstants.GetString(11188))
+                    mValueString = String.Concat(mValueString, StringConstants.GetString(11188))
                 Else
                     If Not IsNumeric(sw.Text) OrElse (CLng(sw.Text) > IntConstants.GetLong(9884) Or CLng(sw.Text) < IntConstants.GetLong(9892)) Then
                         ' One non-numeric or out-of-range box stops the whole read: the message
                         ' names the box, focus moves to it, and the string built so far is dropped.
-                        MsgBox(ErrorFormatter.Concat(StringConstants.GetString(10145), (i + IntConstants.GetInt(9900)).ToString, StringConstants.GetString(11203)), CType(IntConstants.GetInt(9904), MsgBoxStyle), ObjectHolder.SharedValue)
+                        MsgBox(String.Concat(StringConstants.GetString(10145), (i + IntConstants.GetInt(9900)).ToString, StringConstants.GetString(11203)), CType(IntConstants.GetInt(9904), MsgBoxStyle), ObjectHolder.SharedValue)
                         sw.Focus()
                         Return
                     Else
-                        mValueString = Joiner.Concat(mValueString, CLng(sw.Text).ToString(StringConstants.GetString(11188)))
+                        mValueString = String.Concat(mValueString, CLng(sw.Text).ToString(StringConstants.GetString(11188)))
                     End If
                 End If
                 ' No separator is added once i reaches the bound.
-                If i < _configShortValue - IntConstants.GetInt(9908) Then mValueString = Joiner.Concat(mValueString, StringConstants.GetString(10196))
+                If i < _configShortValue - IntConstants.GetInt(9908) Then mValueString = String.Concat(mValueString, StringConstants.GetString(10196))
             End If
         Next
     End Sub

@@ -181,7 +181,7 @@ Partial Public Class FrmMain
             _statusMessage = ""
 
         ElseIf CStr(e.KeyChar) >= StringConstants.GetString(11285) And CStr(e.KeyChar) <= StringConstants.GetString(11288) Then
-            _statusMessage = Joiner.Concat(_statusMessage, CStr(e.KeyChar))
+            _statusMessage = String.Concat(_statusMessage, CStr(e.KeyChar))
         End If
 
     End Sub
@@ -216,17 +216,17 @@ Partial Public Class FrmMain
             ' character in the string matches the checkbox index. Reordering _checkBoxes changes
             ' what the controller receives.
             For i As Integer = IntConstants.GetInt(10488) To IntConstants.GetInt(10496)
-                objCheckBox = ControlCaster.ToCheckBox(_checkBoxes(i))
+                objCheckBox = CType(_checkBoxes(i), CheckBox)
                 If objCheckBox.Checked Then
-                    strRegister = Joiner.Concat(strRegister, StringConstants.GetString(4672))
+                    strRegister = String.Concat(strRegister, StringConstants.GetString(4672))
                 Else
-                    strRegister = Joiner.Concat(strRegister, StringConstants.GetString(9389))
+                    strRegister = String.Concat(strRegister, StringConstants.GetString(9389))
                 End If
             Next
             ' The register string is framed by a fixed prefix and suffix before sending.
             ' SerialPort.Write throws if the port is not open, so the port must be opened before
             ' the timer reaches this branch.
-            _serialPort.Write(ErrorFormatter.Concat(StringConstants.GetString(11303), strRegister, StringConstants.GetString(11173)))
+            _serialPort.Write(String.Concat(StringConstants.GetString(11303), strRegister, StringConstants.GetString(11173)))
 
         End If
 
