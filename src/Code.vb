@@ -49,7 +49,7 @@ Partial Public Class FrmMain
         ' every CorrectedSpectrumSize entries up to LastDataBlockIndex - 1.
         For startblockindex As Integer = 0 To LastDataBlockIndex - 1 Step CorrectedSpectrumSize
             ' CType throws if this entry is not a Label.
-            Dim LowerRightCorner As Label = CType(Me._controlsGroupOne(startblockindex), Label)
+            Dim LowerRightCorner As Label = CType(Me._probeReadingLabels(startblockindex), Label)
 
             ' Get array of controls with a specific name. 
             Dim cSpecValueBox() As Control = Me.Panel1.Controls.Find(TextBoxPrefix + startblockindex.ToString("0"), True)
@@ -64,7 +64,7 @@ Partial Public Class FrmMain
                 ' check above only guarantees that many matches.
                 Dim SpectrumValueBox As TextBox = CType(cSpecValueBox(SpectrumCountLoopIndex), TextBox)
 
-                Dim y As Single = _floatValues(startblockindex)
+                Dim y As Single = _probeValues(startblockindex)
 
                 If RadMicron.Checked = True Then
                     LowerRightCorner.Text = (y).ToString("0.0000")
@@ -113,55 +113,55 @@ Partial Public Class FrmMain
         End If
         ' The six outputs alternate between the ARL1 and ARL2 gains, each with its own factor
         ' box.
-        Me.TxtEncoder1Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder1Value.Text = (_encoderValues(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
         If IsNumeric(TxtEncoder2Factor.Text) = True Then
             SclFactor = CSng(TxtEncoder2Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TxtEncoder2Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder2Value.Text = (_encoderValues(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
         If IsNumeric(TxtEncoder3Factor.Text) = True Then
             SclFactor = CSng(TxtEncoder3Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TxtEncoder3Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder3Value.Text = (_encoderValues(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
         If IsNumeric(TxtEncoder4Factor.Text) = True Then
             SclFactor = CSng(TxtEncoder4Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TxtEncoder4Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder4Value.Text = (_encoderValues(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
         If IsNumeric(TxtEncoder5Factor.Text) = True Then
             SclFactor = CSng(TxtEncoder5Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TxtEncoder5Value.Text = (_channelIndexes(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder5Value.Text = (_encoderValues(ChanNumIndARL1) * SclFactor).ToString("0.0000 dB")
 
         If IsNumeric(TxtEncoder6Factor.Text) = True Then
             SclFactor = CSng(TxtEncoder6Factor.Text)
         Else
             SclFactor = 1.0
         End If
-        Me.TxtEncoder6Value.Text = (_channelIndexes(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
+        Me.TxtEncoder6Value.Text = (_encoderValues(ChanNumIndARL2) * SclFactor).ToString("0.0000 dB")
 
     End Sub
     Private Sub SaveReadings(ByVal LastDataBlockIndex As Integer)
         ' Record most recent data to database.
         Dim PRLDataStr As String = ""
-        For blockindex As Integer = 0 To _configShortValue - 1
+        For blockindex As Integer = 0 To _probeValueCount - 1
             ' A row is written only when the loop reaches LastDataBlockIndex, so if
-            ' _configShortValue is not above it nothing is saved; blocks after it are ignored.
+            ' _probeValueCount is not above it nothing is saved; blocks after it are ignored.
             ' With LastDataBlockIndex = 2 the string is "v0 dB,v1 dB,v2 dB".
             If blockindex < LastDataBlockIndex Then
-                PRLDataStr = PRLDataStr + _floatValues(blockindex).ToString("0.0000 dB") + ","
+                PRLDataStr = PRLDataStr + _probeValues(blockindex).ToString("0.0000 dB") + ","
             ElseIf blockindex = LastDataBlockIndex Then
-                PRLDataStr = PRLDataStr + _floatValues(blockindex).ToString("0.0000 dB")
+                PRLDataStr = PRLDataStr + _probeValues(blockindex).ToString("0.0000 dB")
                 ' OLE DB binds "?" placeholders by position, not by name, so the AddWithValue
                 ' calls must stay in column order.
                 Dim SQLCmd As New OleDbCommand("INSERT INTO ARFARLDATA ([TDateAndTime], [FFTDataStr]) VALUES (?, ?)", Connection)

@@ -15,19 +15,19 @@ Partial Public Class FrmMain
     ''' <summary>
     ''' CShort throws an OverflowException if the stored value falls outside the Short range.
     ''' </summary>
-    Private _configShortValue As Short = CShort(IntConstants.GetValue(10676))
-    Private _configFlagThree As Boolean = IntConstants.GetValue(10680) <> 0
-    Private _floatValues() As Single = New Single(IntConstants.GetValue(10684) - 1) {}
-    Private _configFlagFour As Boolean = IntConstants.GetValue(10688) <> 0
-    Private _controlsGroupOne() As Control = New Control(IntConstants.GetValue(10692) - 1) {}
-    Private _controlsGroupTwo() As Control = New Control(IntConstants.GetValue(10696) - 1) {}
-    Private _channelIndexes() As Integer = New Integer(IntConstants.GetValue(10700) - 1) {}
-    Private _configFlagFive As Boolean = IntConstants.GetValue(10704) <> 0
-    Private _controlsGroupThree() As Control = New Control(IntConstants.GetValue(10708) - 1) {}
-    Private _digitValues() As Integer = New Integer(IntConstants.GetValue(10712) - 1) {}
-    Private _checkBoxes() As Control = New Control(IntConstants.GetValue(10716) - 1) {}
+    Private _probeValueCount As Short = CShort(IntConstants.GetValue(10676))
+    Private _handleMessages As Boolean = IntConstants.GetValue(10680) <> 0
+    Private _probeValues() As Single = New Single(IntConstants.GetValue(10684) - 1) {}
+    Private _redrawCharts As Boolean = IntConstants.GetValue(10688) <> 0
+    Private _probeReadingLabels() As Control = New Control(IntConstants.GetValue(10692) - 1) {}
+    Private _analogInTextBoxes() As Control = New Control(IntConstants.GetValue(10696) - 1) {}
+    Private _encoderValues() As Integer = New Integer(IntConstants.GetValue(10700) - 1) {}
+    Private _rescaleEncoders As Boolean = IntConstants.GetValue(10704) <> 0
+    Private _digitalInputBoxes() As Control = New Control(IntConstants.GetValue(10708) - 1) {}
+    Private _digitalInputStates() As Integer = New Integer(IntConstants.GetValue(10712) - 1) {}
+    Private _digitalOutputCheckBoxes() As Control = New Control(IntConstants.GetValue(10716) - 1) {}
     Private _configFlagSix As Boolean = IntConstants.GetValue(10720) <> 0
-    Private _statusMessage As String = ""
+    Private _typedKeys As String = ""
 
     Public Sub New()
 

@@ -140,9 +140,9 @@ Partial Public Class FrmMain
             While Operators.CompareString(values, Nothing, IntConstants.GetInt(8164) <> 0) <> IntConstants.GetInt(8168)
                 values = SplitAtDelimiter(values, item)
                 If Operators.CompareString(item.Trim(), "", IntConstants.GetInt(8140) <> 0) = IntConstants.GetInt(8144) Then
-                    _floatValues(index) = IntConstants.GetSingle(8148)
+                    _probeValues(index) = IntConstants.GetSingle(8148)
                 ElseIf IsNumeric(item) Then
-                    _floatValues(index) = CSng(item)
+                    _probeValues(index) = CSng(item)
                 Else
                     ' A non-numeric item leaves its slot with its earlier value, but the index
                     ' still advances so later items keep their positions.
@@ -156,8 +156,8 @@ Partial Public Class FrmMain
                 End If
             End While
             ' This records how many positions were consumed, including blank and rejected items.
-            _configShortValue = index
-            _configFlagFour = IntConstants.GetInt(8172) <> 0
+            _probeValueCount = index
+            _redrawCharts = IntConstants.GetInt(8172) <> 0
         End If
     End Sub
 
@@ -171,7 +171,7 @@ Partial Public Class FrmMain
             ' Non-numeric items are skipped without logging, and their slots keep their earlier
             ' values.
             If IsNumeric(item) Then
-                _channelIndexes(index) = CInt(item)
+                _encoderValues(index) = CInt(item)
             End If
             index = index + IntConstants.GetInt(8180)
             If index >= IntConstants.GetInt(8184) Then
@@ -179,8 +179,8 @@ Partial Public Class FrmMain
             End If
         End While
         ' The stored count is derived from the final index.
-        _intCount = CShort(index + IntConstants.GetInt(8196))
-        _configFlagFive = IntConstants.GetInt(8200) <> 0
+        _encoderCount = CShort(index + IntConstants.GetInt(8196))
+        _rescaleEncoders = IntConstants.GetInt(8200) <> 0
     End Sub
 
     ' Stores each digit of the text in the digit array
@@ -196,7 +196,7 @@ Partial Public Class FrmMain
             End If
             ' A non-digit character is skipped, and its slot keeps its earlier value.
             If IsNumeric(digits.Substring(index, IntConstants.GetInt(8224))) Then
-                _digitValues(index) = CInt(digits.Substring(index, IntConstants.GetInt(8224)))
+                _digitalInputStates(index) = CInt(digits.Substring(index, IntConstants.GetInt(8224)))
             End If
         Next
     End Sub
@@ -237,7 +237,7 @@ Partial Public Class FrmMain
         field = ""
         message = message.Trim()
         ' Messages are handled only while this flag is set; otherwise they are ignored.
-        If _configFlagThree Then
+        If _handleMessages Then
             ' A message shorter than the code field leaves field empty, so it is handled as a
             ' non-numeric code.
             If message.Length >= IntConstants.GetInt(8244) + IntConstants.GetInt(8248) Then field = message.Substring(IntConstants.GetInt(8244), IntConstants.GetInt(8248))
@@ -246,7 +246,7 @@ Partial Public Class FrmMain
             Else
                 ' A non-numeric code changes the flag and returns before the assignment at the end
                 ' of this method.
-                _configFlagThree = IntConstants.GetInt(8252) <> 0
+                _handleMessages = IntConstants.GetInt(8252) <> 0
                 Return
             End If
             rest = message.Substring(IntConstants.GetInt(8256), message.Length - IntConstants.GetInt(8260))
@@ -271,7 +271,7 @@ Partial Public Class FrmMain
                     ' A non-numeric item is skipped and leaves subCode unchanged.
                     If IsNumeric(field) Then subCode = CInt(field)
             End Select
-            _configFlagThree = IntConstants.GetInt(8300) <> 0
+            _handleMessages = IntConstants.GetInt(8300) <> 0
         End If
     End Sub
 

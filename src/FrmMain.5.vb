@@ -34,7 +34,7 @@ Partial Public Class FrmMain
             Do Until cRawValue = Nothing
 
                 'Set the right textbox
-                tbActuelebox = CType(_controlsGroupTwo(icount), TextBox)
+                tbActuelebox = CType(_analogInTextBoxes(icount), TextBox)
 
                 'Get the actual string that we want from raw string
                 cRawValue = SplitAtDelimiter(cRawValue, fcDummy)
@@ -62,7 +62,7 @@ Partial Public Class FrmMain
             Loop
 
             'remember the max number of values we can display on request into global variable
-            _configShortValue = icount
+            _probeValueCount = icount
         End If
 
     End Sub
@@ -104,11 +104,11 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9575)))
         If iPos >= IntConstants.GetValue(8388) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8392), IntConstants.GetValue(8396))) Then
-                _intCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404))))
-                LblEncoderChannels.Text = String.Concat(StringConstants.GetString(9582), _intCount.ToString)
+                _encoderCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404))))
+                LblEncoderChannels.Text = String.Concat(StringConstants.GetString(9582), _encoderCount.ToString)
             End If
         Else
-            _intCount = CShort(IntConstants.GetValue(8408))
+            _encoderCount = CShort(IntConstants.GetValue(8408))
             LblEncoderChannels.Text = StringConstants.GetString(9619)
             cMessage = String.Concat(StringConstants.GetString(9658), cRawValue)
             ErrorLog.WriteEntry(cMessage)
@@ -117,10 +117,10 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9721)))
         If iPos >= IntConstants.GetValue(8412) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8416), IntConstants.GetValue(8420))) Then
-                _offsetC = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8424), IntConstants.GetValue(8428))))
+                _digitalInputCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8424), IntConstants.GetValue(8428))))
             End If
         Else
-            _offsetC = CShort(IntConstants.GetValue(8432))
+            _digitalInputCount = CShort(IntConstants.GetValue(8432))
             cMessage = String.Concat(StringConstants.GetString(9728), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
@@ -128,24 +128,24 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9791)))
         If iPos >= IntConstants.GetValue(8436) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8440), IntConstants.GetValue(8444))) Then
-                _offsetD = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8448), IntConstants.GetValue(8452))))
+                _digitalOutputCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8448), IntConstants.GetValue(8452))))
             End If
         Else
-            _offsetD = CShort(IntConstants.GetValue(8456))
+            _digitalOutputCount = CShort(IntConstants.GetValue(8456))
             cMessage = String.Concat(StringConstants.GetString(9798), cRawValue)
             ErrorLog.WriteEntry(cMessage)
         End If
 
-        LblDigitalInputsOutputs.Text = String.Concat(StringConstants.GetString(9861), _offsetC.ToString, StringConstants.GetString(9886), _offsetD.ToString)
+        LblDigitalInputsOutputs.Text = String.Concat(StringConstants.GetString(9861), _digitalInputCount.ToString, StringConstants.GetString(9886), _digitalOutputCount.ToString)
 
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9917)))
         If iPos >= IntConstants.GetValue(8460) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8464), IntConstants.GetValue(8468))) Then
-                _offsetE = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476))))
-                LblTemperatureChannels.Text = String.Concat(StringConstants.GetString(9924), _offsetE.ToString)
+                _temperatureChannelCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476))))
+                LblTemperatureChannels.Text = String.Concat(StringConstants.GetString(9924), _temperatureChannelCount.ToString)
             End If
         Else
-            _offsetE = CShort(IntConstants.GetValue(8480))
+            _temperatureChannelCount = CShort(IntConstants.GetValue(8480))
             LblTemperatureChannels.Text = StringConstants.GetString(9957)
             cMessage = String.Concat(StringConstants.GetString(9992), cRawValue)
             ErrorLog.WriteEntry(cMessage)
@@ -168,7 +168,7 @@ Partial Public Class FrmMain
         If cRawValue.Length > IntConstants.GetValue(8484) Then
 
             'Loop just as long as the data string contains data
-            For iCount = IntConstants.GetValue(8488) To _configShortValue - IntConstants.GetValue(8492) Step IntConstants.GetValue(8524)
+            For iCount = IntConstants.GetValue(8488) To _probeValueCount - IntConstants.GetValue(8492) Step IntConstants.GetValue(8524)
                 If cRawValue = Nothing Then Exit For
 
                 'Find the textbox we need to display the value in
@@ -223,7 +223,7 @@ Partial Public Class FrmMain
         If cRawValue.Length > IntConstants.GetValue(8528) Then
 
             'Loop just as long as the data string contains data
-            For iCount = IntConstants.GetValue(8532) To _configShortValue - IntConstants.GetValue(8536) Step IntConstants.GetValue(8568)
+            For iCount = IntConstants.GetValue(8532) To _probeValueCount - IntConstants.GetValue(8536) Step IntConstants.GetValue(8568)
                 If cRawValue = Nothing Then Exit For
                 Dim tbbox() As Control = Panel1.Controls.Find(String.Concat(StringConstants.GetString(10055), iCount.ToString(StringConstants.GetString(9163))), IntConstants.GetValue(8548) <> 0)
                 If tbbox.Count < IntConstants.GetValue(8552) Then

@@ -110,7 +110,7 @@ Partial Public Class FrmMain
             Panel1.Controls.Add(txtAnalogIn)
             ' The array is indexed by the loop index, so it must have a slot for every value the
             ' loop reaches or this throws.
-            _controlsGroupTwo(index) = txtAnalogIn
+            _analogInTextBoxes(index) = txtAnalogIn
 
             btnMinus = New System.Windows.Forms.Button()
             With btnMinus
@@ -125,7 +125,7 @@ Partial Public Class FrmMain
                 .Tag = index.ToString
             End With
             ' Every minus button shares this handler, and every plus button shares the other.
-            AddHandler btnMinus.Click, AddressOf OnPrimaryButtonClick
+            AddHandler btnMinus.Click, AddressOf OnMinusButtonClick
             Panel1.Controls.Add(btnMinus)
 
             btnPlus = New System.Windows.Forms.Button()
@@ -138,7 +138,7 @@ Partial Public Class FrmMain
                 .Height = IntConstants.GetInteger(8728)
                 .Tag = index.ToString
             End With
-            AddHandler btnPlus.Click, AddressOf OnSecondaryButtonClick
+            AddHandler btnPlus.Click, AddressOf OnPlusButtonClick
             Panel1.Controls.Add(btnPlus)
 
             txtAnalogOutValue = New System.Windows.Forms.TextBox()
@@ -169,7 +169,7 @@ Partial Public Class FrmMain
 
             txtAnalogOutText = New System.Windows.Forms.TextBox()
             With txtAnalogOutText
-                .Name = StringConstants.GetString(10536) & index.ToString(StringConstants.GetString(9163))
+                .Name = TextBoxPrefix & index.ToString(StringConstants.GetString(9163))
                 .Width = IntConstants.GetInteger(8772)
                 .Left = index * .Width + IntConstants.GetInteger(8776)
                 .Top = IntConstants.GetInteger(8780)
@@ -196,14 +196,14 @@ Partial Public Class FrmMain
         TabControl1.TabPages.Remove(TabPageConfiguration)
 
         ' Clear the charts
-        ChartCh1to8.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh1to8.Series(SeriesName).Points.Clear()
         ' Every chart uses the same series name. Looking a series up by a name that does not exist
         ' throws, not returns Nothing.
-        ChartCh9to16.Series(StringConstants.GetString(2278)).Points.Clear()
-        ChartCh17to24.Series(StringConstants.GetString(2278)).Points.Clear()
-        ChartCh25to32.Series(StringConstants.GetString(2278)).Points.Clear()
-        ChartCh33to40.Series(StringConstants.GetString(2278)).Points.Clear()
-        ChartCh41to48.Series(StringConstants.GetString(2278)).Points.Clear()
+        ChartCh9to16.Series(SeriesName).Points.Clear()
+        ChartCh17to24.Series(SeriesName).Points.Clear()
+        ChartCh25to32.Series(SeriesName).Points.Clear()
+        ChartCh33to40.Series(SeriesName).Points.Clear()
+        ChartCh41to48.Series(SeriesName).Points.Clear()
 
         ' With a fixed Minimum and Maximum the axis no longer scales itself to the data. Interval
         ' sets the label and grid step, for example 0 to 100 with step 20 gives six labels.

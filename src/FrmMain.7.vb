@@ -20,7 +20,7 @@ Partial Public Class FrmMain
                 Message = "CheckSet not found: " & i.ToString
                 ErrorLog.WriteEntry(Message)
             Else
-                _controlsGroupOne(i - 8000) = TheControls(0)
+                _probeReadingLabels(i - 8000) = TheControls(0)
             End If
         Next i
 
@@ -33,7 +33,7 @@ Partial Public Class FrmMain
                 ErrorLog.WriteEntry(Message)
                 Exit For
             End If
-            _controlsGroupOne(i - 8000) = TheControls(0)
+            _probeReadingLabels(i - 8000) = TheControls(0)
         Next i
 
         For i As Integer = 8200 To 8244
@@ -43,85 +43,85 @@ Partial Public Class FrmMain
                 ErrorLog.WriteEntry(Message)
                 Exit For
             End If
-            _controlsGroupOne(i - 8000) = TheControls(0)
+            _probeReadingLabels(i - 8000) = TheControls(0)
         Next i
 
     End Sub
 
     Private Sub InitializeButtonArrays()
         ' Slot i holds digital input i + 1. Both arrays need at least 32 slots.
-        _controlsGroupThree(0) = TxtDin1Status
-        _controlsGroupThree(1) = TxtDin2Status
-        _controlsGroupThree(2) = TxtDin3Status
-        _controlsGroupThree(3) = TxtDin4Status
-        _controlsGroupThree(4) = TxtDin5Status
-        _controlsGroupThree(5) = TxtDin6Status
-        _controlsGroupThree(6) = TxtDin7Status
-        _controlsGroupThree(7) = TxtDin8Status
-        _controlsGroupThree(8) = TxtDin9Status
-        _controlsGroupThree(9) = TxtDin10Status
-        _controlsGroupThree(10) = TxtDin11Status
-        _controlsGroupThree(11) = TxtDin12Status
-        _controlsGroupThree(12) = TxtDin13Status
-        _controlsGroupThree(13) = TxtDin14Status
-        _controlsGroupThree(14) = TxtDin15Status
-        _controlsGroupThree(15) = TxtDin16Status
-        _controlsGroupThree(16) = TxtDin17Status
-        _controlsGroupThree(17) = TxtDin18Status
-        _controlsGroupThree(18) = TxtDin19Status
-        _controlsGroupThree(19) = TxtDin20Status
-        _controlsGroupThree(20) = TxtDin21Status
-        _controlsGroupThree(21) = TxtDin22Status
-        _controlsGroupThree(22) = TxtDin23Status
-        _controlsGroupThree(23) = TxtDin24Status
-        _controlsGroupThree(24) = TxtDin25Status
-        _controlsGroupThree(25) = TxtDin26Status
-        _controlsGroupThree(26) = TxtDin27Status
-        _controlsGroupThree(27) = TxtDin28Status
-        _controlsGroupThree(28) = TxtDin29Status
-        _controlsGroupThree(29) = TxtDin30Status
-        _controlsGroupThree(30) = TxtDin31Status
-        _controlsGroupThree(31) = TxtDin32Status
-        _checkBoxes(0) = ChkDOUT1State
+        _digitalInputBoxes(0) = TxtDin1Status
+        _digitalInputBoxes(1) = TxtDin2Status
+        _digitalInputBoxes(2) = TxtDin3Status
+        _digitalInputBoxes(3) = TxtDin4Status
+        _digitalInputBoxes(4) = TxtDin5Status
+        _digitalInputBoxes(5) = TxtDin6Status
+        _digitalInputBoxes(6) = TxtDin7Status
+        _digitalInputBoxes(7) = TxtDin8Status
+        _digitalInputBoxes(8) = TxtDin9Status
+        _digitalInputBoxes(9) = TxtDin10Status
+        _digitalInputBoxes(10) = TxtDin11Status
+        _digitalInputBoxes(11) = TxtDin12Status
+        _digitalInputBoxes(12) = TxtDin13Status
+        _digitalInputBoxes(13) = TxtDin14Status
+        _digitalInputBoxes(14) = TxtDin15Status
+        _digitalInputBoxes(15) = TxtDin16Status
+        _digitalInputBoxes(16) = TxtDin17Status
+        _digitalInputBoxes(17) = TxtDin18Status
+        _digitalInputBoxes(18) = TxtDin19Status
+        _digitalInputBoxes(19) = TxtDin20Status
+        _digitalInputBoxes(20) = TxtDin21Status
+        _digitalInputBoxes(21) = TxtDin22Status
+        _digitalInputBoxes(22) = TxtDin23Status
+        _digitalInputBoxes(23) = TxtDin24Status
+        _digitalInputBoxes(24) = TxtDin25Status
+        _digitalInputBoxes(25) = TxtDin26Status
+        _digitalInputBoxes(26) = TxtDin27Status
+        _digitalInputBoxes(27) = TxtDin28Status
+        _digitalInputBoxes(28) = TxtDin29Status
+        _digitalInputBoxes(29) = TxtDin30Status
+        _digitalInputBoxes(30) = TxtDin31Status
+        _digitalInputBoxes(31) = TxtDin32Status
+        _digitalOutputCheckBoxes(0) = ChkDOUT1State
         ' Slot i holds digital output i + 1.
-        _checkBoxes(1) = ChkDout2State
-        _checkBoxes(2) = ChkDout3State
-        _checkBoxes(3) = ChkDout4State
-        _checkBoxes(4) = ChkDout5State
-        _checkBoxes(5) = ChkDout6State
-        _checkBoxes(6) = ChkDout7State
-        _checkBoxes(7) = ChkDout8State
-        _checkBoxes(8) = ChkDout9State
-        _checkBoxes(9) = ChkDout10State
-        _checkBoxes(10) = ChkDout11State
-        _checkBoxes(11) = ChkDout12State
-        _checkBoxes(12) = ChkDout13State
-        _checkBoxes(13) = ChkDout14State
-        _checkBoxes(14) = ChkDout15State
-        _checkBoxes(15) = ChkDout16State
-        _checkBoxes(16) = ChkDOUT17State
-        _checkBoxes(17) = ChkDOUT18State
-        _checkBoxes(18) = ChkDOUT19State
-        _checkBoxes(19) = ChkDOUT20State
-        _checkBoxes(20) = ChkDOUT21State
-        _checkBoxes(21) = ChkDOUT22State
-        _checkBoxes(22) = ChkDOUT23State
-        _checkBoxes(23) = ChkDOUT24State
-        _checkBoxes(24) = ChkDOUT25State
-        _checkBoxes(25) = ChkDOUT26State
-        _checkBoxes(26) = ChkDOUT27State
-        _checkBoxes(27) = ChkDOUT28State
-        _checkBoxes(28) = ChkDOUT29State
-        _checkBoxes(29) = ChkDOUT30State
-        _checkBoxes(30) = ChkDOUT31State
-        _checkBoxes(31) = ChkDOUT32State
+        _digitalOutputCheckBoxes(1) = ChkDout2State
+        _digitalOutputCheckBoxes(2) = ChkDout3State
+        _digitalOutputCheckBoxes(3) = ChkDout4State
+        _digitalOutputCheckBoxes(4) = ChkDout5State
+        _digitalOutputCheckBoxes(5) = ChkDout6State
+        _digitalOutputCheckBoxes(6) = ChkDout7State
+        _digitalOutputCheckBoxes(7) = ChkDout8State
+        _digitalOutputCheckBoxes(8) = ChkDout9State
+        _digitalOutputCheckBoxes(9) = ChkDout10State
+        _digitalOutputCheckBoxes(10) = ChkDout11State
+        _digitalOutputCheckBoxes(11) = ChkDout12State
+        _digitalOutputCheckBoxes(12) = ChkDout13State
+        _digitalOutputCheckBoxes(13) = ChkDout14State
+        _digitalOutputCheckBoxes(14) = ChkDout15State
+        _digitalOutputCheckBoxes(15) = ChkDout16State
+        _digitalOutputCheckBoxes(16) = ChkDOUT17State
+        _digitalOutputCheckBoxes(17) = ChkDOUT18State
+        _digitalOutputCheckBoxes(18) = ChkDOUT19State
+        _digitalOutputCheckBoxes(19) = ChkDOUT20State
+        _digitalOutputCheckBoxes(20) = ChkDOUT21State
+        _digitalOutputCheckBoxes(21) = ChkDOUT22State
+        _digitalOutputCheckBoxes(22) = ChkDOUT23State
+        _digitalOutputCheckBoxes(23) = ChkDOUT24State
+        _digitalOutputCheckBoxes(24) = ChkDOUT25State
+        _digitalOutputCheckBoxes(25) = ChkDOUT26State
+        _digitalOutputCheckBoxes(26) = ChkDOUT27State
+        _digitalOutputCheckBoxes(27) = ChkDOUT28State
+        _digitalOutputCheckBoxes(28) = ChkDOUT29State
+        _digitalOutputCheckBoxes(29) = ChkDOUT30State
+        _digitalOutputCheckBoxes(30) = ChkDOUT31State
+        _digitalOutputCheckBoxes(31) = ChkDOUT32State
     End Sub
 
 #Region " Inputs and Outputs Changed "
     Private GatewayTypeInUse As Short
     Private CBusTypeInUse As Short
 
-    Private Sub OnPrimaryButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnMinusButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         ' The type name must match exactly, so a subclass of Button is ignored.
         If (sender.GetType().ToString() = "System.Windows.Forms.Button") Then
             Dim Number As Short
@@ -134,7 +134,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub OnSecondaryButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnPlusButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         If (sender.GetType().ToString() = "System.Windows.Forms.Button") Then
             Dim Number As Short
             Dim btxn As Button = DirectCast(sender, Button)

@@ -149,14 +149,14 @@ Partial Public Class FrmMain
     End Sub
 
 #Region "Single Read/Write"
-    Private Sub SendButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnModeSelect.Click
+    Private Sub ModeSelectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnModeSelect.Click
         If BtnModeSelect.Text = StringConstants.GetString(9332) Then
             SendCommand(CType(IntConstants.GetInt(9844), DatabaseSettings.ChannelIndex), StringConstants.GetString(11178))
         Else
             SendCommand(CType(IntConstants.GetInt(9848), DatabaseSettings.ChannelIndex), StringConstants.GetString(11183))
         End If
     End Sub
-    Private Sub PollTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReadOffsets.Click
+    Private Sub ReadOffsetsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReadOffsets.Click
         ' Sends one fixed channel with no parameter, so only the short frame is written.
         SendData(CShort(IntConstants.GetInt(9852)))
     End Sub
@@ -176,7 +176,7 @@ Partial Public Class FrmMain
         Dim mValueString As String = TextHolder.SharedText
         ' The bound is computed as Integer and narrowed by CShort, which throws OverflowException
         ' outside the Short range.
-        For i As Int16 = CShort(IntConstants.GetInt(9856)) To CShort(_configShortValue - IntConstants.GetInt(9860)) Step CShort(IntConstants.GetInt(9912))
+        For i As Int16 = CShort(IntConstants.GetInt(9856)) To CShort(_probeValueCount - IntConstants.GetInt(9860)) Step CShort(IntConstants.GetInt(9912))
             Dim sw As TextBox
             Dim textBoxs() As Control = TabPageConfiguration.Controls.Find(String.Concat(StringConstants.GetString(10055), _
                                                                       i.ToString(StringConstants.GetString(9163))), IntConstants.GetInt(9864) <> 0)
@@ -203,7 +203,7 @@ Partial Public Class FrmMain
                     End If
                 End If
                 ' No separator is added once i reaches the bound.
-                If i < _configShortValue - IntConstants.GetInt(9908) Then mValueString = String.Concat(mValueString, StringConstants.GetString(10196))
+                If i < _probeValueCount - IntConstants.GetInt(9908) Then mValueString = String.Concat(mValueString, StringConstants.GetString(10196))
             End If
         Next
     End Sub

@@ -174,49 +174,49 @@ Partial Public Class FrmMain
         ' cleared whether or not they matched, so a wrong code must be retyped in full.
         If CStr(e.KeyChar) = StringConstants.GetString(11161) Then
 
-            If _statusMessage = StringConstants.GetString(11262) Then
+            If _typedKeys = StringConstants.GetString(11262) Then
                 ' The hidden page goes in at a fixed tab position taken from a constant.
                 TabControl1.TabPages.Insert(IntConstants.GetInt(10436), TabPageConfiguration)
             End If
-            _statusMessage = ""
+            _typedKeys = ""
 
         ElseIf CStr(e.KeyChar) >= StringConstants.GetString(11285) And CStr(e.KeyChar) <= StringConstants.GetString(11288) Then
-            _statusMessage = String.Concat(_statusMessage, CStr(e.KeyChar))
+            _typedKeys = String.Concat(_typedKeys, CStr(e.KeyChar))
         End If
 
     End Sub
 
     Private Sub UpdateStatusAndSend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' This branch only sets _configFlagThree and sends a request with an empty payload. The
+        ' This branch only sets _handleMessages and sends a request with an empty payload. The
         ' indicators and register string are handled only in the other branch, never on the same
         ' tick.
         If _configFlagSix Then
-            _configFlagThree = IntConstants.GetInt(10464) <> 0
+            _handleMessages = IntConstants.GetInt(10464) <> 0
 
             SendCommand(CType(IntConstants.GetInt(10468), DatabaseSettings.ChannelIndex), "")
 
         Else
-            ' _controlsGroupThree and _digitValues are indexed together, so both arrays must cover
+            ' _digitalInputBoxes and _digitalInputStates are indexed together, so both arrays must cover
             ' the whole loop range.
             For i As Integer = IntConstants.GetInt(10472) To IntConstants.GetInt(10484)
                 ' Only an exact match with the constant turns an indicator red. Every other value,
                 ' including unexpected ones, shows green.
-                If _digitValues(i) = IntConstants.GetInt(10476) Then
-                    _controlsGroupThree(i).Text = StringConstants.GetString(11291)
-                    _controlsGroupThree(i).BackColor = Color.Red
+                If _digitalInputStates(i) = IntConstants.GetInt(10476) Then
+                    _digitalInputBoxes(i).Text = StringConstants.GetString(11291)
+                    _digitalInputBoxes(i).BackColor = Color.Red
                 Else
-                    _controlsGroupThree(i).Text = StringConstants.GetString(11298)
-                    _controlsGroupThree(i).BackColor = Color.LawnGreen
+                    _digitalInputBoxes(i).Text = StringConstants.GetString(11298)
+                    _digitalInputBoxes(i).BackColor = Color.LawnGreen
                 End If
             Next
             'Get value
             Dim objCheckBox As CheckBox
             Dim strRegister As String = ""
             ' One character per checkbox is added in index order, so the position of each
-            ' character in the string matches the checkbox index. Reordering _checkBoxes changes
+            ' character in the string matches the checkbox index. Reordering _digitalOutputCheckBoxes changes
             ' what the controller receives.
             For i As Integer = IntConstants.GetInt(10488) To IntConstants.GetInt(10496)
-                objCheckBox = CType(_checkBoxes(i), CheckBox)
+                objCheckBox = CType(_digitalOutputCheckBoxes(i), CheckBox)
                 If objCheckBox.Checked Then
                     strRegister = String.Concat(strRegister, StringConstants.GetString(4672))
                 Else
@@ -230,16 +230,16 @@ Partial Public Class FrmMain
 
         End If
 
-        ' _configFlagFour is recomputed right after the update. That value decides whether the
+        ' _redrawCharts is recomputed right after the update. That value decides whether the
         ' next tick redraws the charts again.
-        If _configFlagFour Then
-            UpdateCharts(_configShortValue)
-            _configFlagFour = IntConstants.GetInt(10500) <> 0
+        If _redrawCharts Then
+            UpdateCharts(_probeValueCount)
+            _redrawCharts = IntConstants.GetInt(10500) <> 0
         End If
 
-        ' While _configFlagFive stays set, scaling runs on every tick.
-        If _configFlagFive Then
-            ScaleValues(_intCount)
+        ' While _rescaleEncoders stays set, scaling runs on every tick.
+        If _rescaleEncoders Then
+            ScaleValues(_encoderCount)
         End If
 
     End Sub

@@ -271,10 +271,10 @@ Partial Public Class FrmMain
     ''' <summary>
     ''' As a Short this count cannot pass 32767. An increment beyond that overflows.
     ''' </summary>
-    Dim _intCount As Short
-    Dim _offsetC As Short
-    Dim _offsetD As Short
-    Dim _offsetE As Short
+    Dim _encoderCount As Short
+    Dim _digitalInputCount As Short
+    Dim _digitalOutputCount As Short
+    Dim _temperatureChannelCount As Short
 
     'Declare control arrays for storing controls of probes, encoder readings, etc.
 End Class
