@@ -67,33 +67,33 @@ Partial Public Class FrmMain
                 Dim y As Single = _probeValues(startblockindex)
 
                 If RadMicron.Checked = True Then
-                    LowerRightCorner.Text = (y).ToString("0.0000")
+                    LowerRightCorner.Text = y.ToString("0.0000")
                 ElseIf RadSubMicron.Checked = True Then
-                    LowerRightCorner.Text = (y).ToString("0.0000 dB")
+                    LowerRightCorner.Text = y.ToString("0.0000 dB")
                 ElseIf RadSubSubMicron.Checked = True Then
-                    LowerRightCorner.Text = (y).ToString("0.0000 dB")
+                    LowerRightCorner.Text = y.ToString("0.0000 dB")
                 Else
                     RadSubMicron.Checked = True
                 End If
 
                 ' Unlike the corner label, this box always shows the dB format whatever range
                 ' is chosen.
-                SpectrumValueBox.Text = (y).ToString("0.0000 dB")
+                SpectrumValueBox.Text = y.ToString("0.0000 dB")
 
                 ' The branches test the thresholds in ascending order, so ChanOfs1 to ChanOfs5
                 ' must increase for each block to land on its own chart.
                 If startblockindex < ChanOfs1 Then
                     Me.ChartCh1to8.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs0, y)
                 ElseIf startblockindex < ChanOfs2 Then
-                    Dim PointID As Integer = Me.ChartCh9to16.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs1, y)
+                    Me.ChartCh9to16.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs1, y)
                 ElseIf startblockindex < ChanOfs3 Then
-                    Dim PointID As Integer = Me.ChartCh17to24.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs2, y)
+                    Me.ChartCh17to24.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs2, y)
                 ElseIf startblockindex < ChanOfs4 Then
                     Me.ChartCh25to32.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs3, y)
                 ElseIf startblockindex < ChanOfs5 Then
-                    Dim PointID As Integer = Me.ChartCh33to40.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs4, y)
+                    Me.ChartCh33to40.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs4, y)
                 Else
-                    Dim PointID As Integer = Me.ChartCh41to48.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs5, y)
+                    Me.ChartCh41to48.Series(SeriesName).Points.AddXY(startblockindex + ChanOfs5, y)
                 End If
             End If
 
@@ -170,7 +170,7 @@ Partial Public Class FrmMain
                 SQLCmd.Parameters.AddWithValue("@TDateAndTime", Now.ToString("yyyy MM/dd HH:mm:ss.fff"))
                 SQLCmd.Parameters.AddWithValue("@FFTDataStr", PRLDataStr)
                 Try
-                    Dim result As Integer = SQLCmd.ExecuteNonQuery()
+                    SQLCmd.ExecuteNonQuery()
                 Catch ex As Exception
                     WriteEntry(ex.Message)
                     WriteEntry(SQLCmd.CommandText)

@@ -64,18 +64,16 @@ Partial Public Class FrmMain
                             Me.Invoke(setOutput, args)
                         Else
                             Dim prefix As String = frame.Substring(IntConstants.GetInt(7936), IntConstants.GetInt(7940))
-                            Dim tag As String = StringConstants.GetText(9160)
                             Dim number As Short = CShort(IntConstants.GetInt(7944))
-                            If Operators.CompareString(prefix, String.Concat(tag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7948) <> 0) = IntConstants.GetInt(7952) Then
+                            If Operators.CompareString(prefix, String.Concat(StringConstants.GetText(9160), number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7948) <> 0) = IntConstants.GetInt(7952) Then
                                 Dim fillControls As New SetTextCallback(AddressOf FillControlsByIndex)
                                 args = New Object(IntConstants.GetInt(7956) - 1) {}
                                 args(IntConstants.GetInt(7960)) = frame.Substring(IntConstants.GetInt(7964), frame.Length - IntConstants.GetInt(7968))
                                 Me.Invoke(fillControls, args)
                             Else
                                 Dim secondPrefix As String = frame.Substring(IntConstants.GetInt(7972), IntConstants.GetInt(7976))
-                                Dim secondTag As String = StringConstants.GetText(9160)
                                 number = CShort(IntConstants.GetInt(7980))
-                                If Operators.CompareString(secondPrefix, String.Concat(secondTag, number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7984) <> 0) = IntConstants.GetInt(7988) Then
+                                If Operators.CompareString(secondPrefix, String.Concat(StringConstants.GetText(9160), number.ToString(StringConstants.GetText(9163)), StringConstants.GetText(9168)), IntConstants.GetInt(7984) <> 0) = IntConstants.GetInt(7988) Then
                                     Dim applyValues As New SetTextCallback(AddressOf ApplyLoadedValues)
                                     args = New Object(IntConstants.GetInt(7992) - 1) {}
                                     args(IntConstants.GetInt(7996)) = frame.Substring(IntConstants.GetInt(8000), frame.Length - IntConstants.GetInt(8004))
@@ -242,7 +240,7 @@ Partial Public Class FrmMain
             ' non-numeric code.
             If message.Length >= IntConstants.GetInt(8244) + IntConstants.GetInt(8248) Then field = message.Substring(IntConstants.GetInt(8244), IntConstants.GetInt(8248))
             If IsNumeric(field) Then
-                code = CShort(CInt(field))
+                code = CShort(field)
             Else
                 ' A non-numeric code changes the flag and returns before the assignment at the end
                 ' of this method.

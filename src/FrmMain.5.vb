@@ -104,7 +104,7 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9575)))
         If iPos >= IntConstants.GetValue(8388) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8392), IntConstants.GetValue(8396))) Then
-                _encoderCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404))))
+                _encoderCount = CShort(cRawValue.Substring(iPos + IntConstants.GetValue(8400), IntConstants.GetValue(8404)))
                 LblEncoderChannels.Text = String.Concat(StringConstants.GetString(9582), _encoderCount.ToString)
             End If
         Else
@@ -117,7 +117,7 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9721)))
         If iPos >= IntConstants.GetValue(8412) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8416), IntConstants.GetValue(8420))) Then
-                _digitalInputCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8424), IntConstants.GetValue(8428))))
+                _digitalInputCount = CShort(cRawValue.Substring(iPos + IntConstants.GetValue(8424), IntConstants.GetValue(8428)))
             End If
         Else
             _digitalInputCount = CShort(IntConstants.GetValue(8432))
@@ -128,7 +128,7 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9791)))
         If iPos >= IntConstants.GetValue(8436) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8440), IntConstants.GetValue(8444))) Then
-                _digitalOutputCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8448), IntConstants.GetValue(8452))))
+                _digitalOutputCount = CShort(cRawValue.Substring(iPos + IntConstants.GetValue(8448), IntConstants.GetValue(8452)))
             End If
         Else
             _digitalOutputCount = CShort(IntConstants.GetValue(8456))
@@ -141,7 +141,7 @@ Partial Public Class FrmMain
         iPos = CShort(cRawValue.IndexOf(StringConstants.GetString(9917)))
         If iPos >= IntConstants.GetValue(8460) Then
             If IsNumeric(cRawValue.Substring(iPos + IntConstants.GetValue(8464), IntConstants.GetValue(8468))) Then
-                _temperatureChannelCount = CShort(CInt(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476))))
+                _temperatureChannelCount = CShort(cRawValue.Substring(iPos + IntConstants.GetValue(8472), IntConstants.GetValue(8476)))
                 LblTemperatureChannels.Text = String.Concat(StringConstants.GetString(9924), _temperatureChannelCount.ToString)
             End If
         Else

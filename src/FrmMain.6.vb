@@ -27,7 +27,7 @@ Partial Public Class FrmMain
         ' The port names go after the fixed entries already in the list. If GetPortNames returns
         ' an empty array, the loop body never runs and only the fixed entries are offered.
         For I = IntConstants.GetInteger(8620) To asPorts.Length - 1 Step IntConstants.GetInteger(8624)
-            Dim pid As Integer = ComboSerialPorts.Items.Add(asPorts(I))
+            ComboSerialPorts.Items.Add(asPorts(I))
         Next I
 
         With ComboBaudRate
