@@ -292,8 +292,8 @@ Namespace Global.App.Shared
     End Module
 
     Module ErrorLog
-        Private Const OpenKeyName As String = ".\ErrLog.txt"
-        Private OpenKeyStream As FileStream
+        Private Const LogFileName As String = ".\ErrLog.txt"
+        Private LogStream As FileStream
         Private wrtext As StreamWriter
         Private EmitLog As Boolean
         Private NewLogCreated As Boolean
@@ -304,13 +304,13 @@ Namespace Global.App.Shared
             ' Create empties an existing log; Append keeps earlier entries. The path is relative
             ' to the current directory.
             If NewLogCreated Then
-                OpenKeyStream = New FileStream(".\ErrLog.txt", FileMode.Create, FileAccess.Write)
+                LogStream = New FileStream(LogFileName, FileMode.Create, FileAccess.Write)
                 NewLogCreated = True
             Else
-                OpenKeyStream = New FileStream(".\ErrLog.txt", FileMode.Append, FileAccess.Write)
+                LogStream = New FileStream(LogFileName, FileMode.Append, FileAccess.Write)
             End If
             ' The writer buffers, so entries reach the file only on Flush or Close.
-            wrtext = New StreamWriter(OpenKeyStream)
+            wrtext = New StreamWriter(LogStream)
         End Sub
         ''' <summary>
         ''' Must follow Initialize, since both the writer and the stream are closed here.
@@ -321,7 +321,7 @@ Namespace Global.App.Shared
                 wrtext.Close()
             Catch ex As Exception
             End Try
-            OpenKeyStream.Close()
+            LogStream.Close()
         End Sub
         Sub WriteEntry(ByRef LogString As String)
 
