@@ -163,7 +163,7 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "Combo Boxes"
-    Private Sub HideDataTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHideConfiguration.Click
+    Private Sub HideConfigurationTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHideConfiguration.Click
         ' Only the tab is removed. TabPageConfiguration and its text boxes stay alive, so
         ' ReadInputValues can still find them.
         TabControl1.TabPages.Remove(TabPageConfiguration)
